@@ -1,0 +1,6 @@
+''' <summary>
+''' This class has no members and no behaviour.
+''' </summary>
+Public Class ClasseVide
+
+End Class

@@ -1,0 +1,113 @@
+Imports System.IO
+Imports ESRI
+Imports ESRI.ArcGIS
+Imports ESRI.ArcGIS.ArcMapUI
+Imports ESRI.ArcGIS.Display
+Imports ESRI.ArcGIS.Framework
+Imports ESRI.ArcGIS.Geodatabase
+Imports ESRI.ArcGIS.Geometry
+Imports ESRI.ArcGIS.Catalog
+Imports ESRI.ArcGIS.Output
+Imports ESRI.ArcGIS.SystemUI
+Imports ESRI.ArcGIS.Carto
+Imports System.Runtime.InteropServices
+Imports ESRI.ArcGIS.ADF.CATIDs
+
+''' <summary>
+''' Command that makes an area of interest from a rectangle dragged on the map.
+''' </summary>
+<Guid("95FF1557-7C99-4231-80DD-BAE99FB12591")> _
+Public Class UAOCmdDrawRectAOI
+    Inherits UAOCmdDrawAOI
+
+    <DllImport("gdi32.dll", EntryPoint:="DeleteObject")> _
+    Private Shared Function DeleteObject(ByVal hObject As IntPtr) As Boolean
+    End Function
+
+    <ComRegisterFunction()> _
+    Public Shared Sub Reg(ByVal regKey As String)
+        MxCommands.Register(regKey)
+    End Sub
+
+    <ComUnregisterFunction()> _
+    Public Shared Sub Unreg(ByVal regKey As String)
+        MxCommands.Unregister(regKey)
+    End Sub
+
+    Public Sub New()
+        MyBase.New()
+
+        m_MxApplication = Nothing
+        m_Map = Nothing
+
+        m_NumCommands = 1
+        m_Enabled = True
+        m_Message = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Message")  'Localizable text
+        m_Tooltip = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Tooltip")  'Localizable text
+        m_Category = "ArcMapPlugin"
+        m_Name = "UAOCmdDrawRectAOI"
+
+
+        m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Caption") 'Localizable text 
+        Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
+        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\RectAOI.bmp")
+        If m_bitmap IsNot Nothing Then
+            m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))
+            m_hBitmap = m_bitmap
+        End If
+    End Sub
+
+
+    Public Overrides ReadOnly Property Caption() As String
+        Get
+            m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Caption")  'Localizable text 
+            Return m_Caption
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Tooltip() As String
+        Get
+            m_Tooltip = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Tooltip")  'Localizable text
+            Return m_Tooltip
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property Message() As String
+        Get
+            m_Message = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Message")  'Localizable text 
+            Return m_Message
+        End Get
+    End Property
+
+    Protected Overrides Function DrawAOI() As IGeometricFigure
+        Dim mActiveView As IActiveView
+        Dim layerout As IFeatureLayer = Nothing
+        Dim createdGeometricFigure As IGeometricFigure
+
+        Dim ScreenSymbol As ISimpleLineSymbol = New SimpleLineSymbolClass
+        Dim geom As ESRI.ArcGIS.Geometry.IGeometry
+        Dim col As IRgbColor = New RgbColorClass
+        col.Blue = 0
+        col.Red = 255
+        col.Green = 0
+        ScreenSymbol.Color = col
+        ScreenSymbol.Style = esriSimpleLineStyle.esriSLSDash
+        ' The dashed red outline is only the on-screen feedback while dragging.
+        ScreenSymbol.Width = 3
+        mActiveView = m_Map
+
+        Dim RubberRect As IRubberBand
+        Dim ScreenDisp As IScreenDisplay = mActiveView.ScreenDisplay
+        ' This rubber band returns a polygon rather than an envelope, so the same ConvertPolygon
+        ' path as the polygon command applies.
+        RubberRect = New RubberRectangularPolygonClass
+        geom = RubberRect.TrackNew(ScreenDisp, ScreenSymbol)
+        ' The map's spatial reference is attached so the converted polygon carries the map's
+        ' coordinate system.
+        geom.SpatialReference = m_Map.SpatialReference
+        ' The result of ConvertPolygon is returned as it is.
+        createdGeometricFigure = ArcGISWrapper.ConvertPolygon(geom)
+
+        Return createdGeometricFigure
+    End Function
+End Class
