@@ -96,7 +96,7 @@ Imports System.Configuration.Install
         Dim ExitCode As Integer
         Dim oProcess As Process
 
-        Dim oProcessStartInfo As New ProcessStartInfo(Command1, Command2)
+        Dim oProcessStartInfo As New ProcessStartInfo(Command1.Trim(Chr(34)).Replace("\", Path.DirectorySeparatorChar), Command2)
 
         oProcessStartInfo.CreateNoWindow = True
         ' Shell execute must be off for CreateNoWindow to take effect.
