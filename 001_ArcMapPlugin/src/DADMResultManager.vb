@@ -201,7 +201,7 @@ Public Class DADMResultManager
     ''' "MultiPolygon" add points. Any other type, or JSON that imports as null, gives an empty
     ''' polygon. A top-level value that is not a JSON object fails the cast and throws.
     ''' </summary>
-    Private Function JSONGeometryToArcGISPolygon(ByVal p_JSONContents As String) As IPolygon
+    Private Function JSONGeometryToArcGISPolygon(ByVal p_JSONContents As String) As ESRI.ArcGIS.Geometry.IPolygon
 
         Dim pResultPolygon As IPointCollection = New PolygonClass
 

@@ -70,7 +70,7 @@ Public Class UAOCmdDeleteAOI
 
         ' The icon is loaded from Ressources\icons beside the assembly; a missing file makes the
         ' constructor throw, so the command is not created.
-        m_bitmap = New Bitmap(asmBase & "\Ressources\icons\DeleteAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(asmBase, "Ressources", "icons", "DeleteAOI.bmp"))
         If m_bitmap IsNot Nothing Then
             ' Make the bitmap transparent using its corner pixel color.
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

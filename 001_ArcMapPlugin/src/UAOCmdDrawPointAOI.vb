@@ -52,7 +52,7 @@ Public Class UAOCmdDrawPointAOI
 
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdDrawPointAOI.Caption") 'Localizable text 
         Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\PointAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(parentDirectory, "Ressources", "icons", "PointAOI.bmp"))
         If m_bitmap IsNot Nothing Then
             ' The colour of the top-left pixel becomes transparent, so the icon background must be
             ' painted in that colour.

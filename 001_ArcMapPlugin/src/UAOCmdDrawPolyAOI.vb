@@ -46,7 +46,7 @@ Public Class UAOCmdDrawPolyAOI
 
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdDrawPolyAOI.Caption") 'Localizable text 
         Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\PolyAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(parentDirectory, "Ressources", "icons", "PolyAOI.bmp"))
         If m_bitmap IsNot Nothing Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))
             m_hBitmap = m_bitmap

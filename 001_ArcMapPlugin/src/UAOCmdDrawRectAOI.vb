@@ -50,7 +50,7 @@ Public Class UAOCmdDrawRectAOI
 
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdDrawRectAOI.Caption") 'Localizable text 
         Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\RectAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(parentDirectory, "Ressources", "icons", "RectAOI.bmp"))
         If m_bitmap IsNot Nothing Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))
             m_hBitmap = m_bitmap

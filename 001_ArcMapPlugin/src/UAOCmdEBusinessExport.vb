@@ -61,7 +61,7 @@ Public Class UAOCmdEBusinessExport
         m_Name = "UAOCmdEBusinessExport"
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdEBusinessExport.Caption") 'Localizable text 
         Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\CSVExport.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(parentDirectory, "Ressources", "icons", "CSVExport.bmp"))
         If m_bitmap IsNot Nothing Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))
             m_hBitmap = m_bitmap

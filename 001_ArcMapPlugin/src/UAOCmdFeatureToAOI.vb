@@ -50,7 +50,7 @@ Public Class UAOCmdFeatureToAOI
 
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdFeatureToAOI.Caption") 'Localizable text 
         Dim parentDirectory As String = Directory.GetParent(MyBase.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(parentDirectory & "\Ressources\icons\FeatureAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(parentDirectory, "Ressources", "icons", "FeatureAOI.bmp"))
         If m_bitmap IsNot Nothing Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))
             m_hBitmap = m_bitmap

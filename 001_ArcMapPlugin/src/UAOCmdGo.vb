@@ -82,7 +82,7 @@ Public Class UAOCmdGo
 
         ' Loaded from Ressources\icons beside the assembly. The colour of the top-left pixel
         ' becomes transparent.
-        m_bitmap = New Bitmap(AssemblyPath & "\Ressources\icons\GO.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(AssemblyPath, "Ressources", "icons", "GO.bmp"))
 
         If Not (m_bitmap Is Nothing) Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

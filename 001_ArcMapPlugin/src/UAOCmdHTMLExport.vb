@@ -73,7 +73,7 @@ Public Class UAOCmdHTMLExport
 
         Dim AssemblyPath As String = Directory.GetParent(Me.GetType.Assembly.Location).FullName
 
-        m_bitmap = New Bitmap(AssemblyPath & "\Ressources\icons\HTMLExport.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(AssemblyPath, "Ressources", "icons", "HTMLExport.bmp"))
 
         If Not (m_bitmap Is Nothing) Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

@@ -73,7 +73,7 @@ Public Class UAOCmdKMZExport
 
     ' The icon file must exist beside the DLL. The Bitmap constructor throws when it is absent,
     ' and the command cannot be created.
-    m_bitmap = New Bitmap(ImagePath &  "\Ressources\icons\KMZExport.bmp")
+    m_bitmap = New Bitmap(IO.Path.Combine(ImagePath, "Ressources", "icons", "KMZExport.bmp"))
 		If (m_bitmap IsNot Nothing) Then
 			' The colour of the top-left pixel becomes transparent, so the icon background must
 			' reach that corner.

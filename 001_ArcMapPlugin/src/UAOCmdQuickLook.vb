@@ -70,7 +70,7 @@ Public Class UAOCmdQuickLook
 
         m_Caption = BLanguageManager.GetInstance().GetValue("UAOCmdQuickLook.Caption")
         Dim ImagePath As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName  ' get the dll path
-        m_bitmap = New Bitmap(ImagePath & "\Ressources\icons\Quicklook.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(ImagePath, "Ressources", "icons", "Quicklook.bmp"))
 
         If Not (m_bitmap Is Nothing) Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

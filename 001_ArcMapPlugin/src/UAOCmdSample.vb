@@ -62,7 +62,7 @@ Public Class UAOCmdSample
 
         ' The icon is loaded from Ressources\icons beside the assembly; if the file is missing the
         ' Bitmap constructor throws and the command cannot be created.
-        m_bitmap = New Bitmap(asmBase & "\Ressources\icons\EmptyButton.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(asmBase, "Ressources", "icons", "EmptyButton.bmp"))
         If m_bitmap IsNot Nothing Then
             ' Make the bitmap transparent using its corner pixel color.
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

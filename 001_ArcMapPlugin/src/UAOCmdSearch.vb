@@ -79,7 +79,7 @@ Public Class UAOCmdSearch
         m_Caption = BLanguageManager.GetInstance().GetValue("UAOCmdSearch.Caption")
 
         Dim IconsDirectoryPath As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(IconsDirectoryPath & "\Ressources\icons\Search.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(IconsDirectoryPath, "Ressources", "icons", "Search.bmp"))
         If (Not (m_bitmap) Is Nothing) Then
             ' The colour of the top-left pixel is taken as the background and made transparent.
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

@@ -75,7 +75,7 @@ Public Class UAOCmdSearchPreferences
         m_Caption = BLanguageManager.GetInstance().GetValue("UAOCmdSearchPreferences.Caption")
 
         Dim IconsDirectoryPath As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(IconsDirectoryPath & "\Ressources\icons\Preferences.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(IconsDirectoryPath, "Ressources", "icons", "Preferences.bmp"))
         If Not m_bitmap Is Nothing Then
             ' Transparency is taken from pixel (1,1), not the corner pixel used by the search
             ' command.

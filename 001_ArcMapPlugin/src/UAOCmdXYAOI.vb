@@ -74,7 +74,7 @@ Public Class UAOCmdXYAOI
         Dim l_Bmp As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
         ' The icon is loaded from the add-in folder. The background colour is read from pixel (0,
         ' 0) and made transparent.
-        m_bitmap = New Bitmap(l_Bmp & "\Ressources\icons\XYAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(l_Bmp, "Ressources", "icons", "XYAOI.bmp"))
 
         If Not m_bitmap Is Nothing Then
             m_bitmap.MakeTransparent(m_bitmap.GetPixel(0, 0))

@@ -98,7 +98,7 @@ Public Class UAOCmdZoomToAOI
         ' The icon is read from a Ressources\icons folder next to the add-in assembly. If the file
         ' is absent, the Bitmap constructor throws and the command cannot be created.
         Dim l_Bmp As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
-        m_bitmap = New Bitmap(l_Bmp & "\Ressources\icons\ZoomAOI.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(l_Bmp, "Ressources", "icons", "ZoomAOI.bmp"))
 
         If Not m_bitmap Is Nothing Then
             ' The colour of the top-left pixel becomes transparent, so the icon file must have its

@@ -88,7 +88,7 @@ Public Class UAOIconGarroria
         Dim l_Bmp As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
         ' The icon is read from a Ressources\icons folder next to the add-in assembly. If the file
         ' is absent, the Bitmap constructor throws.
-        m_bitmap = New Bitmap(l_Bmp & "\Ressources\icons\garroria.bmp")
+        m_bitmap = New Bitmap(IO.Path.Combine(l_Bmp, "Ressources", "icons", "garroria.bmp"))
         If Not m_bitmap Is Nothing Then
             ' For this icon the transparent colour is taken from pixel (4, 9), not from the
             ' corner, so that pixel must hold the background colour.

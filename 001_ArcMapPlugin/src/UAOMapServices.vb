@@ -106,7 +106,7 @@ Public Class UAOMapServices
                         Dim sourceControlPoints As IPointCollection = New Multipoint
                         ' ControlPoints of the Quadrangle
                         Dim targetControlPoints As IPointCollection = New Multipoint
-                        Dim envControlPoints As IPointCollection = New Polygon
+                        Dim envControlPoints As IPointCollection = New ESRI.ArcGIS.Geometry.Polygon
                         ' gets properties of the raster to be georeferenced
                         Dim rasterProperties As IRasterProps = raster
                         Dim rasterDefaultProps As IRasterDefaultProps = raster
@@ -193,7 +193,7 @@ Public Class UAOMapServices
                         geometryFromFile.SpatialReference = m_SpatialReference
 
 
-                        Dim envGeometryFromFile As IPolygon = envControlPoints
+                        Dim envGeometryFromFile As ESRI.ArcGIS.Geometry.IPolygon = envControlPoints
                         MsgBox(envGeometryFromFile.ExteriorRingCount)
 
                         ' define a PolynomialXform by two sets of corresponding points

@@ -1,7 +1,6 @@
 namespace ESRI.ArcGIS.GeoDatabaseUI
 {
     using ESRI.ArcGIS.Display;
-    using ESRI.ArcGIS.esriSystem;
     using ESRI.ArcGIS.Geodatabase;
     using ESRI.ArcGIS.Geometry;
     using System;

@@ -12,6 +12,8 @@ namespace ESRI.ArcGIS.GeoDatabaseUI {
 
 		public virtual extern void Show([In] [ComAliasName("ESRI.ArcGIS.esriSystem.OLE_HANDLE")] int parentHWnd, [In] ref ESRI.ArcGIS.Display.tagRECT initialExtent, [In] bool initiallyVisible);
 
+		public virtual extern event ITableViewEvents_OnCellMoveEventHandler OnCellMove;
+		public virtual extern event ITableViewEvents_OnSelectToggleEventHandler OnSelectToggle;
         extern ESRI.ArcGIS.Geodatabase.IQueryFilter ITableView2.QueryFilter {
             [param:In]
             [param:MarshalAs(UnmanagedType.Interface)]

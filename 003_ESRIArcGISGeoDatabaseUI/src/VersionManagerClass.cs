@@ -6,6 +6,9 @@ namespace ESRI.ArcGIS.GeoDatabaseUI {
 	public class VersionManagerClass : VersionManager, IVersionManager, IVersionManagerEvents_Event, ESRI.ArcGIS.Display.IConnectionPointContainer
     {
 		public virtual extern void DoModal([In] [MarshalAs(UnmanagedType.Interface)] ESRI.ArcGIS.Geodatabase.IVersionedWorkspace vw);
+		public virtual extern event IVersionManagerEvents_OnVersionRenamedEventHandler OnVersionRenamed;
+		public virtual extern event IVersionManagerEvents_OnVersionDeletedEventHandler OnVersionDeleted;
+		public virtual extern event IVersionManagerEvents_OnVersionCreatedEventHandler OnVersionCreated;
 
 		public virtual extern void EnumConnectionPoints([MarshalAs(UnmanagedType.Interface)] out ESRI.ArcGIS.Display.IEnumConnectionPoints ppEnum);
 
