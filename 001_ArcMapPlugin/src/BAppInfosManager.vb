@@ -195,6 +195,7 @@ Public Class BAppInfosManager
         Dim tempLanguageFileName = m_dAppInfos.DownloadLanguageFile(languageUrl)
         Dim languageFileName = Path.Combine(installDirAbsolutePath, Path.GetFileName(tempLanguageFileName))
         If tempLanguageFileName IsNot Nothing AndAlso File.Exists(tempLanguageFileName) Then
+            File.Delete(languageFileName)
             File.Move(tempLanguageFileName, languageFileName)
         End If
         Return languageFileName

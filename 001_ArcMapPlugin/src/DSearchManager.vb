@@ -351,6 +351,7 @@ Public Class DSearchManager
                     l_Response = request.GetResponse
                     Dim l_ReadStream As System.IO.StreamReader = New System.IO.StreamReader(l_Response.GetResponseStream)
                     Dim Result As String = l_ReadStream.ReadToEnd
+                    l_Response.Close()
 
                     Dim JSONContents As Jayrock.Json.JsonObject
                     JSONContents = Jayrock.Json.Conversion.JsonConvert.Import(Result)
@@ -397,6 +398,7 @@ Public Class DSearchManager
                         If webEx.Response IsNot Nothing Then
                             Dim l_ReadStream As System.IO.StreamReader = New System.IO.StreamReader(webEx.Response.GetResponseStream)
                             Dim Result As String = l_ReadStream.ReadToEnd
+                            webEx.Response.Close()
 
                             strParamXML = vbCrLf & Result
 
@@ -420,6 +422,7 @@ Public Class DSearchManager
                     'We read to the end of the stream
                     Dim streamResponse As IO.StreamReader = New IO.StreamReader(myHttpWebResponse.GetResponseStream)
                     Dim l_ResponseXML As String = streamResponse.ReadToEnd
+                    myHttpWebResponse.Close()
 
 
                     ParseXml(l_ResponseXML, satellite, resultPathDir)
@@ -441,6 +444,7 @@ Public Class DSearchManager
                     l_Response = request.GetResponse
                     Dim l_ReadStream As System.IO.StreamReader = New System.IO.StreamReader(l_Response.GetResponseStream)
                     Dim Result As String = l_ReadStream.ReadToEnd
+                    l_Response.Close()
 
                     Dim JSONContents As Jayrock.Json.JsonObject
                     JSONContents = Jayrock.Json.Conversion.JsonConvert.Import(Result)

@@ -43,9 +43,11 @@ Imports System.Runtime.InteropServices
 
         'Add any initialization after the InitializeComponent() call
         BAppInfosManager.GetInstance().Load()
-        ' Language files are read from Resources\languages beside the add-in assembly, so that
-        ' folder has to be deployed next to it.
-        Dim path As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Me.GetType().Assembly.Location), "Resources\languages")
+        ' The languages to install are those of the newest application infos on the server.
+        BSettings.GetInstance().Load()
+        CType(New DAppInfos(), IDAppInfos).LoadNewestAppInfos()
+        ' Language files are read from Ressources\languages beside the add-in assembly.
+        Dim path As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Me.GetType().Assembly.Location), "Ressources\languages")
         Call BAppInfosManager.GetInstance().InstallAllLanguageFiles(path)
     End Sub
 

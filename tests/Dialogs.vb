@@ -1,0 +1,52 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+''' <summary>
+''' Answers the modal forms and message boxes that a job opens, in the order given, as the user
+''' would: a timer of the test's thread runs inside their modal loops. A form that no answer is
+''' left for is closed and listed in Unexpected.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+
+    ''' <summary>The texts of the message boxes that opened.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Unexpected As New List(Of String)
+    Private ReadOnly m_Answers As Queue(Of Action(Of Form))
+    Private ReadOnly m_Seen As New HashSet(Of Form)
+    Private WithEvents m_Timer As New Timer With {.Interval = 50}
+
+    Public Sub New(ByVal ParamArray p_Answers As Action(Of Form)())
+        m_Answers = New Queue(Of Action(Of Form))(p_Answers)
+        m_Timer.Start()
+    End Sub
+
+    ''' <summary>Clicks the button whose text is p_Text (OK, Yes, No... of a message box).</summary>
+    Public Shared Function Press(ByVal p_Text As String) As Action(Of Form)
+        Return Sub(f) Controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = p_Text).PerformClick()
+    End Function
+
+    ''' <summary>The form's controls, nested ones included.</summary>
+    Public Shared Function Controls(ByVal p_Parent As Control) As IEnumerable(Of Control)
+        Return p_Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
+        For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not (l_Form.Visible AndAlso l_Form.Modal AndAlso m_Seen.Add(l_Form)) Then Continue For
+            Dim l_Text As FieldInfo = l_Form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If l_Text IsNot Nothing Then Messages.Add(CStr(l_Text.GetValue(l_Form)))
+            If m_Answers.Count = 0 Then
+                Unexpected.Add(l_Form.Text & If(l_Text Is Nothing, "", ": " & Messages.Last()))
+                l_Form.Close()
+            Else
+                m_Answers.Dequeue()(l_Form)
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Stop()
+    End Sub
+
+End Class

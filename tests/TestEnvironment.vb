@@ -1,0 +1,79 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+
+''' <summary>
+''' What the plug-in finds on a user's machine, made once per test run: a home folder and TEMP of
+''' its own, the plug-in's settings naming the port of this run, a storage directory under the home
+''' folder, and the catalogue stand-in on that port.
+''' </summary>
+Public Module TestEnvironment
+
+    Public Home As String
+    Public Port As Integer
+    Public StorageDirectory As String
+    Private m_Servers As New List(Of Process)
+
+    Public Sub Prepare()
+        If Home IsNot Nothing Then Return
+        Home = Path.Combine(Path.GetTempPath(), "plugin-tests-" & Process.GetCurrentProcess().Id)
+        StorageDirectory = Path.Combine(Home, "data")
+        Directory.CreateDirectory(StorageDirectory)
+        Directory.CreateDirectory(Path.Combine(Home, "temp"))
+        Environment.SetEnvironmentVariable("HOMEDRIVE", "")
+        Environment.SetEnvironmentVariable("HOMEPATH", Home)
+        Environment.SetEnvironmentVariable("TEMP", Path.Combine(Home, "temp"))
+        Port = FreePort()
+
+        Dim l_Dictionary As String() = File.ReadAllLines(Path.Combine(PluginFolder, "Ressources", "languages", "dictionary.EN.txt"))
+        Dim l_UserFolder As String = Path.Combine(Home, Value(l_Dictionary, "Vendor"), Value(l_Dictionary, "Application"))
+        Directory.CreateDirectory(l_UserFolder)
+        ' The plug-in reads the server URLs from its default settings, the rest from the user's.
+        Dim l_Default As String = Path.Combine(PluginFolder, "Ressources", "settings.xml")
+        File.WriteAllText(l_Default, Text.RegularExpressions.Regex.Replace(File.ReadAllText(l_Default), "(127\.0\.0\.1(:|%3a))\d+", "${1}" & Port))
+        File.WriteAllText(Path.Combine(l_UserFolder, "settings.xml"), Text.RegularExpressions.Regex.Replace(File.ReadAllText(l_Default),
+                          "<StorageDirectory>.*</StorageDirectory>", "<StorageDirectory>" & StorageDirectory & "</StorageDirectory>"))
+        StartServer(Port)
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf StopServers
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf StopServers
+    End Sub
+
+    ''' <summary>The folder of the plug-in's DLL, with its Ressources.</summary>
+    Public ReadOnly Property PluginFolder As String
+        Get
+            Return Path.GetDirectoryName(GetType(ArcMapPlugin.UAOExtension).Assembly.Location)
+        End Get
+    End Property
+
+    ''' <summary>Starts the catalogue stand-in on p_Port (with its version arguments) and waits until it answers.</summary>
+    Public Function StartServer(ByVal p_Port As Integer, ParamArray p_Arguments As String()) As Process
+        Dim l_Server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(PluginFolder, "CatalogServer.exe") & """ " & p_Port & " " & String.Join(" ", p_Arguments)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        m_Servers.Add(l_Server)
+        For l_Try As Integer = 1 To 100
+            Try
+                Using l_Client As New TcpClient("127.0.0.1", p_Port)
+                    Return l_Server
+                End Using
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Throw New InvalidOperationException("The catalogue stand-in does not answer on port " & p_Port)
+    End Function
+
+    Private Sub StopServers(ByVal sender As Object, ByVal e As EventArgs)
+        m_Servers.ForEach(Sub(p) If Not p.HasExited Then p.Kill())
+    End Sub
+
+    Public Function FreePort() As Integer
+        Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
+        l_Listener.Start()
+        FreePort = CType(l_Listener.LocalEndpoint, IPEndPoint).Port
+        l_Listener.Stop()
+    End Function
+
+    Private Function Value(ByVal p_Lines As String(), ByVal p_Key As String) As String
+        Return p_Lines.First(Function(l) l.StartsWith(p_Key & "=")).Substring(p_Key.Length + 1)
+    End Function
+
+End Module
