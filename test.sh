@@ -2,12 +2,13 @@
 # Builds the whole solution and runs every test assembly under Mono; installs what is missing.
 set -uo pipefail
 cd "$(dirname "$0")"
-if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null; then
-  apt-get update && apt-get install -y mono-complete xvfb xauth || exit 1
+if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null || ! command -v xdg-open >/dev/null; then
+  apt-get update && apt-get install -y mono-complete xvfb xauth xdg-utils || exit 1
 fi
 dotnet build ArcMapPlugin.sln || exit 1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-export MONO_IOMAP=all
+# Backslash paths of the code (MONO_IOMAP); explorer.exe is the stand-in in stubs/Desktop.
+export MONO_IOMAP=all PATH="$PWD/stubs/Desktop:$PATH"
 passed=0; failed=0; ran=0
 for dll in tests/bin/Debug/net48/Tests.dll; do
   out=$(xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1); rc=$?

@@ -32,6 +32,7 @@ Public Class Dialogs
     End Function
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
+        m_Seen.RemoveWhere(Function(f) Not f.Visible) ' a form shown again is answered again
         For Each l_Form As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not (l_Form.Visible AndAlso l_Form.Modal AndAlso m_Seen.Add(l_Form)) Then Continue For
             Dim l_Text As FieldInfo = l_Form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)

@@ -21,7 +21,7 @@ Public Module TestEnvironment
         Directory.CreateDirectory(StorageDirectory)
         Directory.CreateDirectory(Path.Combine(Home, "temp"))
         Environment.SetEnvironmentVariable("HOMEDRIVE", "")
-        Environment.SetEnvironmentVariable("HOMEPATH", Home)
+        Environment.SetEnvironmentVariable("HOMEPATH", Home.TrimStart("/"c)) ' read as "\" & HOMEPATH
         Environment.SetEnvironmentVariable("TEMP", Path.Combine(Home, "temp"))
         Port = FreePort()
 

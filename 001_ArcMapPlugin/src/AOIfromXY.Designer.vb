@@ -135,12 +135,12 @@ Partial Class AOIfromXY
         '
         Me.PolygonDataGrid.AllowUserToResizeColumns = False
         Me.PolygonDataGrid.AllowUserToResizeRows = False
-        Me.PolygonDataGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.PolygonDataGrid.AutoSizeRowsMode = System.Windows.Forms.DataGridViewAutoSizeRowsMode.AllCells
         Me.PolygonDataGrid.BackgroundColor = System.Drawing.SystemColors.ButtonFace
         Me.PolygonDataGrid.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.PolygonDataGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.PolygonDataGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.LatitudeCol, Me.LongitudeCol})
+        Me.PolygonDataGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.PolygonDataGrid.Location = New System.Drawing.Point(11, 28)
         Me.PolygonDataGrid.MultiSelect = False
         Me.PolygonDataGrid.Name = "PolygonDataGrid"

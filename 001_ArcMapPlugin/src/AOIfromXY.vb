@@ -62,8 +62,8 @@ Public Class AOIfromXY
 
         'Modify the label indicating the coordiantes format and precision expected
         Dim DDMS As String = "DecimalDegree"
-        Me.LabelDescCoordFormat.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordPrecision" & DDMS)
-        Me.LabelDescCoordPrecision.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordFormat" & DDMS)
+        Me.LabelDescCoordFormat.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordFormat" & DDMS)
+        Me.LabelDescCoordPrecision.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordPrecision" & DDMS)
 
     End Sub
 
@@ -126,8 +126,8 @@ Public Class AOIfromXY
         Else
             DDMS = "DMS"
         End If
-        Me.LabelDescCoordFormat.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordPrecision" & DDMS)
-        Me.LabelDescCoordPrecision.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordFormat" & DDMS)
+        Me.LabelDescCoordFormat.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordFormat" & DDMS)
+        Me.LabelDescCoordPrecision.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordPrecision" & DDMS)
 
     End Sub
 
@@ -177,12 +177,12 @@ Public Class AOIfromXY
                 Dim i As Integer
                 'I don't handle the last row
                 For i = 0 To PolygonDataGrid.Rows.Count - 2
-                    RetrievedPolygon.Add(New LatLng(PolygonDataGrid.Rows(i).Cells(0).Value, PolygonDataGrid.Rows(i).Cells(1).Value))
+                    RetrievedPolygon.Add(New LatLng(CellDegrees(i, 0), CellDegrees(i, 1)))
                 Next
                 ' Closes the ring by appending the first point again, unless the last entered
                 ' point already equals it. A ring the user typed closed gets no duplicate vertex.
                 If Not (PolygonDataGrid.Rows(0).Cells(0).Value = PolygonDataGrid.Rows(PolygonDataGrid.Rows.Count - 2).Cells(0).Value AndAlso PolygonDataGrid.Rows(0).Cells(1).Value = PolygonDataGrid.Rows(PolygonDataGrid.Rows.Count - 2).Cells(1).Value) Then
-                    RetrievedPolygon.Add(New LatLng(PolygonDataGrid.Rows(0).Cells(0).Value, PolygonDataGrid.Rows(0).Cells(1).Value))
+                    RetrievedPolygon.Add(New LatLng(CellDegrees(0, 0), CellDegrees(0, 1)))
                 End If
                 RetrievedGeometricFigure = RetrievedPolygon
             Case 2 'Point...
@@ -205,6 +205,14 @@ Public Class AOIfromXY
         End Select
 
         Return RetrievedGeometricFigure
+    End Function
+
+    ''' <summary>
+    ''' The decimal degrees of a polygon cell, which holds DMS text in DMS mode.
+    ''' </summary>
+    Private Function CellDegrees(ByVal p_Row As Integer, ByVal p_Column As Integer) As Double
+        Dim l_Value As Object = PolygonDataGrid.Rows(p_Row).Cells(p_Column).Value
+        Return If(CStr(l_Value).Contains("°"), GeoUtils.Convert_Decimal(l_Value), CDbl(l_Value))
     End Function
 
     ''' <summary>

@@ -82,7 +82,7 @@ Public Class AngleOfIncidenceUC
                 incidence.IncidenceAngleId = retrieveFromValue(incidence.FromDegree, incidence.ToDegree).IncidenceAngleId
             End If
             AngleOfIncidenceComboBox.SelectedIndex = incidence.IncidenceAngleId
-            AngleOfIncidenceComboBox.SelectedItem = incidence
+            If AngleOfIncidenceComboBox.Items.Contains(incidence) Then AngleOfIncidenceComboBox.SelectedItem = incidence
             AngleOfIncidenceToTextBox.Text = incidence.ToDegree
         End Set
     End Property

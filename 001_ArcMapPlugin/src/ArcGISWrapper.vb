@@ -45,7 +45,8 @@ Public Class ArcGISWrapper
     Public Shared Function ConvertPolygon(ByRef p_Polygon As ESRI.ArcGIS.Geometry.IGeometry) As IPolygon
         ' The geometry must implement IPointCollection, or DirectCast throws
         ' InvalidCastException. A closing vertex, if there is one, is copied as a separate
-        ' point.
+        ' point. Nothing gives Nothing.
+        If p_Polygon Is Nothing Then Return Nothing
         Dim GeomColl As ESRI.ArcGIS.Geometry.IPointCollection = DirectCast(p_Polygon, ESRI.ArcGIS.Geometry.IPointCollection)
         Dim polygon As New Polygon()
         Dim latlng As LatLng

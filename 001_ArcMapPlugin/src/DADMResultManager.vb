@@ -211,10 +211,10 @@ Public Class DADMResultManager
             Dim coords As JsonArray = CType(pJsonObject.Item("coordinates"), JsonArray)
             Dim strCoords As String = coords.ToString()
             If geometryType = "Polygon" Then
-                ' Every ring's positions are appended in order to the same point collection. For
-                ' example, {"type":"Polygon","coordinates":[[[0,0],[4,0],[4,3],[0,0]]]} gives the
-                ' four points (0,0), (4,0), (4,3) and (0,0).
+                ' Each ring (outer ring and holes) becomes its own ring of the result, as for a
+                ' MultiPolygon member.
                 For Each linearRing As JsonArray In coords
+                    Dim pRing As IPointCollection = New RingClass
                     For Each jsonCoord As JsonArray In linearRing
                         Dim pPoint As IPoint = New PointClass
                         ' Only the first two members of each position are read, as x then y. A
@@ -223,8 +223,9 @@ Public Class DADMResultManager
                         Dim _x As Double = NumberUtils.ToDouble(jsonCoord.Item(0).ToString)
                         Dim _y As Double = NumberUtils.ToDouble(jsonCoord.Item(1).ToString)
                         pPoint.PutCoords(_x, _y)
-                        pResultPolygon.AddPoint(pPoint)
+                        pRing.AddPoint(pPoint)
                     Next
+                    CType(pResultPolygon, IGeometryCollection).AddGeometry(pRing)
                 Next
             ElseIf geometryType = "MultiPolygon" Then
                 ' This is the same object viewed as a geometry collection, so whole rings can be

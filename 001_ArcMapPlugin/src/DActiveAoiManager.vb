@@ -76,9 +76,9 @@ Public Class DActiveAOIManager
             l_FeatCursor = Me.m_FeatureClass.Search(l_queryFilter, False)
 
             If Not l_FeatCursor Is Nothing Then
-                ' At least one feature is expected here.
+                ' An empty class gives no geometry.
                 Dim feature As IFeature = l_FeatCursor.NextFeature
-                l_geom = feature.Shape
+                If feature IsNot Nothing Then l_geom = feature.Shape
                 feature = l_FeatCursor.NextFeature
                 ' More than one feature breaks the single-AOI rule and is raised as a BException
                 ' with a localized message.

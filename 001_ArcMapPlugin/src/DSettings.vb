@@ -845,7 +845,7 @@ Public Class DSettings : Implements IDSettings
 			If Not (OSInternetSettings.Address.Host Is Nothing OrElse OSInternetSettings.Address.Host.Length <= 0) Then
 				BSettings.GetInstance().ProxyServer.UseProxy = True
 				BSettings.GetInstance().ProxyServer.ProxyServerURL = OSInternetSettings.Address.Host
-				BSettings.GetInstance().ProxyServer.ProxyIgnoredAddresses = OSInternetSettings.BypassList.ToString()
+				BSettings.GetInstance().ProxyServer.ProxyIgnoredAddresses = String.Join(";", OSInternetSettings.BypassList)
 			End If
 
 			If Not (OSInternetSettings.Address.Port = 0) Then

@@ -31,7 +31,7 @@ Public Class DegreesMinutesSeconds
 		' The text must contain "°"; the degrees are everything before it.
 		Degrees = Val(Left(dms1, Len_ - 1))
 		Minutes = CInt(Val(Mid(dms1, Len_ + 1, Len_2 - Len_)))
-		Seconds = CInt(Val(Mid(dms1, Len_2 + 1, Len(dms1) - Len_2 - 2)))
+		Seconds = CInt(Val(Mid(dms1, Len_2 + 1)))
 
 	End Sub
 

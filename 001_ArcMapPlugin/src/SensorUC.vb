@@ -26,8 +26,9 @@ Public Class SensorUC
         Set(ByVal value As String)
             SelectPanchromatic(False)
             SelectMultispectral(False)
-            ' Any other value, including "", checks both children. The parent box is never touched
-            ' here.
+            ' The parent box, which the getter reads as both, is cleared. Any other value, including
+            ' "", checks both children.
+            SensorColorTreeView.Nodes(0).Checked = False
             Select Case value
                 Case "PANCHROMATIC"
                     SelectPanchromatic(True)

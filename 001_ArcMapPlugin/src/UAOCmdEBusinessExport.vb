@@ -232,9 +232,9 @@ Public Class UAOCmdEBusinessExport
                         ' still exported.
                         Try
                             Dim exportSceneCriteria As IBExportSceneCriteria = New BExportSceneCriteria()
-                            ' Each quicklook is looked up as <scene Id>.jpg and falls back to the
-                            ' placeholder image.
-                            quicklookPath = IO.Path.Combine(defaultQuickImgPath, daliResult.Id & ".jpg")
+                            ' Each quicklook is looked up as <scene Id><shift>.jpg and falls back to
+                            ' the placeholder image.
+                            quicklookPath = IO.Path.Combine(defaultQuickImgPath, daliResult.Id & Right(daliResult.Shift, 1) & ".jpg")
                             If File.Exists(quicklookPath) = False Then
                                 quicklookPath = defaultGlobalImgPath
                             End If
@@ -262,7 +262,11 @@ Public Class UAOCmdEBusinessExport
                 csvFilePath = BExportScenesManager.GetInstance().ExportScenesAs(exportScenes, "CSV", m_FrmCSVExport.OutputDirTextBox.Text)
                 ' The file URL hands the file to the shell, which opens it with the application
                 ' associated with the file type.
-                Process.Start("file:///" & csvFilePath)
+                ' Where no program opens a file URL (Mono outside Windows), the list stays written, unopened.
+                Try
+                    Process.Start("file:///" & csvFilePath)
+                Catch ex As System.ComponentModel.Win32Exception
+                End Try
             End If
         End If
     End Sub

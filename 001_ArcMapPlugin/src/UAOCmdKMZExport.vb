@@ -239,7 +239,7 @@ Public Class UAOCmdKMZExport
               'Créer un scene
               Dim aScene As IBExportSceneCriteria = New BExportSceneCriteria
 
-              Dim imgPath2 As String = Path.Combine(imageDirPath, result2.Id & ".jpg")
+              Dim imgPath2 As String = Path.Combine(imageDirPath, result2.Id & Right(result2.Shift, 1) & ".jpg")
               If (Not (System.IO.File.Exists(imgPath2))) Then
                 imgPath2 = kmzNotInitializedImgPath
               End If

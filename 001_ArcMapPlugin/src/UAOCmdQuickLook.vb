@@ -229,12 +229,13 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                         ' #CORE-2986: Download the image that is not to be geolocated first
                         namingConvention = Right(result2.Shift, 1)
 
-                        ' The plain preview is fetched first; only the second, reprojected file is
-                        ' placed on the map.
+                        ' The plain preview is fetched first, as <Id><shift>.jpg, the name the exports
+                        ' look for; only the second, reprojected file (<Id><shift>_4326.jpg) is placed
+                        ' on the map.
                         imgFilename = BQuickLookmanager.GetInstance.DownloadQuicklook(result2.ImageUrl, result2.Id & namingConvention, "", "")
 
                         '#3CORE-2956 -- Telecharger le QL à géolocaliser avec l'option SRS=EPSG:4326
-                        rasterFilePath = BQuickLookmanager.GetInstance.DownloadQuicklook(result2.ImageUrl & "&PR=4326", result2.Id & namingConvention, "", "")
+                        rasterFilePath = BQuickLookmanager.GetInstance.DownloadQuicklook(result2.ImageUrl & "&PR=4326", result2.Id & namingConvention & "_4326", "", "")
 
                         'Positionner les ql reçus sur la carte
                         If File.Exists(rasterFilePath) Then

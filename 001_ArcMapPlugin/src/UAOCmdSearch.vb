@@ -157,7 +157,7 @@ Public Class UAOCmdSearch
     Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClick
 
         ' Recomputed on every click because the AOI can be set or cleared between two clicks.
-        Me.l_FrmSearch.SearchByIdBtn.Enabled = BActiveAOIManager.GetInstance().AOIisSet() ' Valeur de l'AOI connue dans ActiveAOIManager
+        Me.l_FrmSearch.SearchByIdBtn.Enabled = Me.l_FrmSearch.SearchTabControl.SelectedIndex > 0 AndAlso (Me.l_FrmSearch.SearchTabControl.SelectedTab IsNot Me.l_FrmSearch.TabPage4 OrElse BActiveAOIManager.GetInstance().AOIisSet())
         showSearchDialog(Me.l_FrmSearch)
     End Sub
 

@@ -149,6 +149,8 @@ Public Class UAOCmdSearchPreferences
         BSettings.GetInstance().ResetDefaultPreferences()
 
         m_FrmSearchPreferences.Init()
+        ' The incidence angle is shown again only by ReLoadLanguage.
+        m_FrmSearchPreferences.ReLoadLanguage()
     End Sub
 
     Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClick
@@ -164,7 +166,8 @@ Public Class UAOCmdSearchPreferences
             BSettings.GetInstance().AoiContraints.MaxCloudCoverage = Me.m_FrmSearchPreferences.MaxCloudCoverage()
             BSettings.GetInstance().IncidenceAngle = Me.m_FrmSearchPreferences.IncidenceAngle() ' maximum possible
             BSettings.GetInstance().Save()
-
+            ' The next Go searches with the new preferences.
+            BSearchManager.GetInstance().Load()
         End If
 
     End Sub

@@ -1005,10 +1005,9 @@ Public Class UAOMapServices
     ''' <param name="p_LayerName">The name of the layer to be searched for.</param>
     ''' <returns>The name of the group layer, empty string when not found.</returns>
     Public Shared Function FindContainingLayerName(ByRef p_MxDocument As ESRI.ArcGIS.ArcMapUI.IMxDocument, ByRef p_Layer As ESRI.ArcGIS.Carto.ILayer, ByRef p_LayerName As String) As String
-        ' The result is "root" for a top-level match, the direct parent group's name for a nested
-        ' match, and "" when the name is absent. With group "Sat" at the top level holding "A",
-        ' searching for "A" from Nothing returns "Sat". A group actually named "root" cannot be
-        ' told apart from a top-level match.
+        ' The result is "" for a top-level match (the map, as AddRasterLayer expects it) and when
+        ' the name is absent, and the direct parent group's name for a nested match. With group
+        ' "Sat" at the top level holding "A", searching for "A" from Nothing returns "Sat".
         Dim i As Integer = 0
         Dim tempLayer As ESRI.ArcGIS.Carto.ILayer = Nothing
         Dim result As String = ""
@@ -1025,7 +1024,7 @@ Public Class UAOMapServices
             While i < layerCount And result = ""
                 tempLayer = mapLayers.Layer(i)
                 If tempLayer.Name = p_LayerName Then
-                    result = "root"
+                    result = ""
                     Return result
                 End If
                 If TypeOf (tempLayer) Is IGroupLayer Then

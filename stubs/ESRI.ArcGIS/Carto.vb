@@ -191,7 +191,18 @@ Namespace ESRI.ArcGIS.Carto
         Public Property SpatialReference As ISpatialReference Implements IMap.SpatialReference
         Public Property ScreenDisplay As IScreenDisplay = New ScreenDisplay Implements IActiveView.ScreenDisplay
         Public Property Extent As IEnvelope Implements IActiveView.Extent
-        Public Property ExportFrame As esriSystem.tagRECT Implements IActiveView.ExportFrame
+            Get
+                Return ScreenDisplay.DisplayTransformation.VisibleBounds
+            End Get
+            Set(value As IEnvelope)
+                ScreenDisplay.DisplayTransformation.VisibleBounds = value
+            End Set
+        End Property
+        Public ReadOnly Property ExportFrame As esriSystem.tagRECT Implements IActiveView.ExportFrame
+            Get
+                Return ScreenDisplay.DisplayTransformation.DeviceFrame
+            End Get
+        End Property
 
         Public ReadOnly Property LayerCount As Integer Implements IMap.LayerCount, IMapLayers.LayerCount
             Get

@@ -45,14 +45,19 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
         End Function
     End Class
 
+    ' An image file of the workspace's folder, with its size in pixels.
     Public Class RasterDataset
         Implements IRasterDataset, IDataset
         Public ReadOnly Property Name As String Implements IDataset.Name
         Public ReadOnly Property Workspace As IWorkspace Implements IDataset.Workspace
+        Public ReadOnly Property Size As Drawing.Size
 
         Public Sub New(p_Name As String, p_Workspace As IWorkspace)
             Name = p_Name
             Workspace = p_Workspace
+            Using l_Image = Drawing.Image.FromFile(IO.Path.Combine(p_Workspace.PathName, p_Name).Replace("\"c, IO.Path.DirectorySeparatorChar))
+                Size = l_Image.Size
+            End Using
         End Sub
 
         Public Function CreateDefaultRaster() As IRaster Implements IRasterDataset.CreateDefaultRaster
@@ -74,6 +79,8 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
 
         Public Sub AppendBands(bands As IRasterDataset) Implements IRasterBandCollection.AppendBands
             Me.Bands.Add(bands)
+            Width = DirectCast(bands, RasterDataset).Size.Width
+            Height = DirectCast(bands, RasterDataset).Size.Height
         End Sub
 
         Public ReadOnly Property DefaultPixelWidth As Double Implements IRasterDefaultProps.DefaultPixelWidth

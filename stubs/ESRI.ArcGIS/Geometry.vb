@@ -125,7 +125,12 @@ Namespace ESRI.ArcGIS.Geometry
             End Get
         End Property
 
+        ' Degrees go to the projected system; other projections are not rebuilt.
         Public Sub Project(newReferenceSystem As ISpatialReference) Implements IGeometry.Project
+            If TypeOf newReferenceSystem Is ProjectedCoordinateSystem AndAlso Not TypeOf SpatialReference Is ProjectedCoordinateSystem Then
+                m_Parts.ForEach(Sub(p_Part) p_Part.ForEach(AddressOf DirectCast(newReferenceSystem, ProjectedCoordinateSystem).Forward))
+            End If
+            SpatialReference = newReferenceSystem
         End Sub
 
         Public ReadOnly Property PointCount As Integer Implements IPointCollection.PointCount
@@ -151,7 +156,7 @@ Namespace ESRI.ArcGIS.Geometry
             Return l_Copy
         End Function
 
-        Private Shared Function CopyOf(p_Point As IPoint) As IPoint
+        Protected Shared Function CopyOf(p_Point As IPoint) As IPoint
             Dim l_Copy As New PointClass With {.SpatialReference = p_Point.SpatialReference}
             l_Copy.PutCoords(p_Point.X, p_Point.Y)
             Return l_Copy
@@ -204,18 +209,65 @@ Namespace ESRI.ArcGIS.Geometry
             m_Parts.AddRange(DirectCast(inGeometry, PointCollection).m_Parts)
         End Sub
 
+        ''' <summary>
+        ''' Splits each ring where it crosses itself, then turns every ring clockwise and closes it.
+        ''' </summary>
         Public Sub Simplify() Implements ITopologicalOperator4.Simplify
+            ' A point equal to the next one (the closing point too) is dropped first.
+            m_Parts = m_Parts.SelectMany(Function(p_Part) Split(p_Part.Where(Function(p, i) p.X <> p_Part((i + 1) Mod p_Part.Count).X OrElse p.Y <> p_Part((i + 1) Mod p_Part.Count).Y).ToList())).ToList()
+            For Each l_Ring In m_Parts
+                If Cross(l_Ring).Sum() > 0 Then l_Ring.Reverse()
+                If l_Ring.Count > 0 Then l_Ring.Add(CopyOf(l_Ring(0)))
+            Next
         End Sub
 
+        ' The ring cut in two at the first crossing of two segments that are not neighbours, each half cut again.
+        Private Shared Function Split(p_Ring As List(Of IPoint)) As IEnumerable(Of List(Of IPoint))
+            Dim n = p_Ring.Count
+            For i = 0 To n - 3
+                For j = i + 2 To If(i = 0, n - 2, n - 1)
+                    Dim a = p_Ring(i), b = p_Ring(i + 1), c = p_Ring(j), d = p_Ring((j + 1) Mod n)
+                    Dim l_Det = (b.X - a.X) * (d.Y - c.Y) - (b.Y - a.Y) * (d.X - c.X)
+                    If l_Det = 0 Then Continue For
+                    Dim t = ((c.X - a.X) * (d.Y - c.Y) - (c.Y - a.Y) * (d.X - c.X)) / l_Det
+                    Dim u = ((c.X - a.X) * (b.Y - a.Y) - (c.Y - a.Y) * (b.X - a.X)) / l_Det
+                    If t <= 0 OrElse t >= 1 OrElse u <= 0 OrElse u >= 1 Then Continue For
+                    Dim x As IPoint = New PointClass With {.X = a.X + t * (b.X - a.X), .Y = a.Y + t * (b.Y - a.Y)}
+                    Return Split({x}.Concat(p_Ring.Skip(i + 1).Take(j - i)).ToList()).Concat(
+                           Split(p_Ring.Take(i + 1).Concat({x}).Concat(p_Ring.Skip(j + 1)).ToList()))
+                Next
+            Next
+            Return {p_Ring}
+        End Function
+
+        ' x(i)·y(i+1) − x(i+1)·y(i) for each side of a ring: their sum is twice the area, negative when clockwise.
+        Private Shared Function Cross(p_Ring As List(Of IPoint)) As List(Of Double)
+            Return p_Ring.Select(Function(p, i) p.X * p_Ring((i + 1) Mod p_Ring.Count).Y - p_Ring((i + 1) Mod p_Ring.Count).X * p.Y).ToList()
+        End Function
+
+        ''' <summary>Positive for clockwise rings, as the rings are after Simplify.</summary>
         Public ReadOnly Property Area As Double Implements IArea.Area
             Get
-                Return 0
+                Return -m_Parts.Sum(Function(p_Ring) Cross(p_Ring).Sum()) / 2
             End Get
         End Property
 
         Public ReadOnly Property Centroid As IPoint Implements IArea.Centroid
             Get
-                Return New PointClass With {.SpatialReference = SpatialReference}
+                Dim l_Centroid As IPoint = New PointClass With {.SpatialReference = SpatialReference}
+                Dim l_Sixfold = -6 * Area
+                If l_Sixfold = 0 Then
+                    l_Centroid.PutCoords((Envelope.XMin + Envelope.XMax) / 2, (Envelope.YMin + Envelope.YMax) / 2)
+                    Return l_Centroid
+                End If
+                For Each l_Ring In m_Parts
+                    Dim l_Cross = Cross(l_Ring)
+                    For i = 0 To l_Ring.Count - 1
+                        Dim l_Next = l_Ring((i + 1) Mod l_Ring.Count)
+                        l_Centroid.PutCoords(l_Centroid.X + (l_Ring(i).X + l_Next.X) * l_Cross(i) / l_Sixfold, l_Centroid.Y + (l_Ring(i).Y + l_Next.Y) * l_Cross(i) / l_Sixfold)
+                    Next
+                Next
+                Return l_Centroid
             End Get
         End Property
     End Class
@@ -341,6 +393,17 @@ Namespace ESRI.ArcGIS.Geometry
         End Property
 
         Public Sub SetDomain(xMin As Double, xMax As Double, yMin As Double, yMax As Double) Implements ISpatialReference.SetDomain
+        End Sub
+
+        ''' <summary>
+        ''' Longitude/latitude degrees to metres of the cylindrical equal-area projection on the
+        ''' authalic sphere, true to scale on the standard parallel.
+        ''' </summary>
+        Friend Sub Forward(p_Point As IPoint)
+            Const k_Radius As Double = 6371007.2
+            Dim l_Cos = Math.Cos(StandardParallel1 * Math.PI / 180)
+            p_Point.PutCoords(FalseEasting + k_Radius * (p_Point.X - m_CentralMeridianDegrees) * Math.PI / 180 * l_Cos,
+                              FalseNorthing + k_Radius * Math.Sin(p_Point.Y * Math.PI / 180) / l_Cos)
         End Sub
     End Class
 

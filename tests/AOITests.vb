@@ -1,0 +1,243 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports ArcMapPlugin
+Imports ESRI.ArcGIS.ArcMap
+Imports ESRI.ArcGIS.ArcMapUI
+Imports ESRI.ArcGIS.Carto
+Imports ESRI.ArcGIS.Display
+Imports ESRI.ArcGIS.Geodatabase
+Imports ESRI.ArcGIS.Geometry
+
+''' <summary>
+''' The AOI jobs as the host runs them: the tools track a shape handed to the screen display, the
+''' dialogs are filled by the user. Each test starts and ends with no AOI stored.
+''' </summary>
+Public Class AOITests
+    Implements IDisposable
+
+    Private ReadOnly m_Application As New MxApplication()
+
+    Public Sub New()
+        TestEnvironment.Prepare()
+        Call New UAOExtension().Startup(m_Application)
+        BActiveAOIManager.GetInstance().Delete()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BActiveAOIManager.GetInstance().Delete()
+    End Sub
+
+    Private ReadOnly Property Document As MxDocument
+        Get
+            Return CType(m_Application.Document, MxDocument)
+        End Get
+    End Property
+
+    Private ReadOnly Property Map As Map
+        Get
+            Return CType(Document.FocusMap, Map)
+        End Get
+    End Property
+
+    ''' <summary>Chooses the tool and presses the mouse on the map; the user gives the points (x, y pairs).</summary>
+    Private Sub Draw(ByVal p_Tool As UAOCmdDrawAOI, ByVal ParamArray p_XY As Double())
+        CType(Map.ScreenDisplay, ScreenDisplay).Tracker = Function(k) Enumerable.Range(0, p_XY.Length \ 2).Select(Function(i) CType(New PointClass With {.X = p_XY(2 * i), .Y = p_XY(2 * i + 1)}, IPoint)).ToList()
+        p_Tool.OnCreate(m_Application)
+        p_Tool.OnClick()
+        p_Tool.OnMouseDown(1, 0, 100, 100)
+    End Sub
+
+    Private Sub Click(ByVal p_Command As ESRI.ArcGIS.SystemUI.ICommand)
+        p_Command.OnCreate(m_Application)
+        p_Command.OnClick()
+    End Sub
+
+    ''' <summary>The control reached through the given names, each nested in the one before.</summary>
+    Private Shared Function Find(ByVal p_Parent As Control, ByVal ParamArray p_Names As String()) As Control
+        For Each l_Name In p_Names
+            p_Parent = Dialogs.Controls(p_Parent).First(Function(c) c.Name = l_Name)
+        Next
+        Return p_Parent
+    End Function
+
+    Private Shared Sub Press(ByVal p_Form As Form, ByVal p_Button As String)
+        CType(Find(p_Form, p_Button), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Area in km² of a longitude/latitude box on the authalic sphere.</summary>
+    Private Shared Function BoxKm2(ByVal p_West As Double, ByVal p_South As Double, ByVal p_East As Double, ByVal p_North As Double) As Double
+        Return 6371.0072 ^ 2 * (p_East - p_West) * Math.PI / 180 * (Math.Sin(p_North * Math.PI / 180) - Math.Sin(p_South * Math.PI / 180))
+    End Function
+
+    ''' <summary>One AOI row of the given area, the "AOI" layer on it, the view on its bounds enlarged 1.5 times.</summary>
+    Private Sub AssertAOI(ByVal p_West As Double, ByVal p_South As Double, ByVal p_East As Double, ByVal p_North As Double, Optional ByVal p_Km2 As Double = 0)
+        Dim l_Class As IFeatureClass = CType(UAOMapServices.GetLayer(Document, "AOI"), IFeatureLayer).FeatureClass
+        Assert.Equal(1, CType(l_Class, ITable).RowCount(Nothing))
+        Dim l_Feature As IFeature = l_Class.Search(Nothing, False).NextFeature()
+        If p_Km2 = 0 Then p_Km2 = BoxKm2(p_West, p_South, p_East, p_North)
+        Assert.InRange(CDbl(l_Feature.Value(l_Feature.Fields.FindField("AOI_SqKm"))), p_Km2 * 0.99, p_Km2 * 1.01)
+        Dim l_Width = (p_East - p_West) / 4, l_Height = (p_North - p_South) / 4
+        Assert.Equal({p_West - l_Width, p_South - l_Height, p_East + l_Width, p_North + l_Height}, {Map.Extent.XMin, Map.Extent.YMin, Map.Extent.XMax, Map.Extent.YMax}, New RoundedComparer())
+        Assert.True(BActiveAOIManager.GetInstance().AOIisSet)
+    End Sub
+
+    Private Class RoundedComparer
+        Implements IEqualityComparer(Of Double)
+        Public Overloads Function Equals(ByVal x As Double, ByVal y As Double) As Boolean Implements IEqualityComparer(Of Double).Equals
+            Return Math.Abs(x - y) < 0.000001
+        End Function
+        Public Overloads Function GetHashCode(ByVal obj As Double) As Integer Implements IEqualityComparer(Of Double).GetHashCode
+            Return 0
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub DrawingARectangleMakesTheAOI()
+        Draw(New UAOCmdDrawRectAOI(), 12, 40, 10, 42)
+        AssertAOI(10, 40, 12, 42)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingAPolygonMakesTheAOI()
+        Draw(New UAOCmdDrawPolyAOI(), 0, 0, 0, 2, 1, 2, 1, 1, 2, 1, 2, 0)
+        AssertAOI(0, 0, 2, 2, BoxKm2(0, 0, 2, 1) + BoxKm2(0, 1, 1, 2))
+    End Sub
+
+    <Fact>
+    Public Sub ClickingAPointWithARadiusMakesTheAOI()
+        Using l_Dialogs As New Dialogs(Sub(f)
+                                           Find(f, "DblPointRadius").Text = "10"
+                                           Press(f, "CreateAOIBtn")
+                                       End Sub)
+            Draw(New UAOCmdDrawPointAOI(), 5, 45)
+            Assert.Empty(l_Dialogs.Unexpected)
+        End Using
+        Dim l_Lat = 10 / 111.06, l_Lon = l_Lat / Math.Cos(Math.PI / 4)
+        AssertAOI(5 - l_Lon, 45 - l_Lat, 5 + l_Lon, 45 + l_Lat)
+    End Sub
+
+    ''' <summary>
+    ''' Each tab of the coordinates dialog; the polygon is typed in decimal degrees, then shown in
+    ''' degrees-minutes-seconds (40.515625° is 40° 30' 56.25") before it is created.
+    ''' </summary>
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub TypedCoordinatesMakeTheAOI(ByVal p_Tab As Integer)
+        Using l_Dialogs As New Dialogs(Sub(f)
+                                           CType(Find(f, "TabControls"), TabControl).SelectedIndex = p_Tab
+                                           Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", "42", "10", "RectBottomRightLatLngGeoCoordinate", "40", "12", "PointLatLngGeoCoordinate", "45", "5"}
+                                           For i = 0 To 6 Step 3
+                                               Find(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
+                                               Find(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 2)
+                                           Next
+                                           Find(f, "DblPointRadius").Text = "10"
+                                           Dim l_Grid = CType(Find(f, "PolygonDataGrid"), DataGridView)
+                                           l_Grid.RowCount = 5
+                                           Dim l_Points = {40, 10, 40.515625, 10, 40.515625, 11, 40, 11}
+                                           For i = 0 To 7
+                                               l_Grid.Rows(i \ 2).Cells(i Mod 2).Value = l_Points(i)
+                                           Next
+                                           CType(Find(f, "dmsRadBtn"), RadioButton).Checked = (p_Tab = 1)
+                                           Press(f, "CreateAOIBtn")
+                                       End Sub)
+            Click(New UAOCmdXYAOI())
+            Assert.Empty(l_Dialogs.Unexpected)
+        End Using
+        Dim l_Lat = 10 / 111.06, l_Lon = l_Lat / Math.Cos(Math.PI / 4)
+        Select Case p_Tab
+            Case 0 : AssertAOI(10, 40, 12, 42)
+            Case 1 : AssertAOI(10, 40, 11, 40 + 30 / 60 + 56 / 3600)
+            Case 2 : AssertAOI(5 - l_Lon, 45 - l_Lat, 5 + l_Lon, 45 + l_Lat)
+        End Select
+    End Sub
+
+    <Fact>
+    Public Sub APolygonOfTwoPointsIsRefusedAndTheDialogShownAgain()
+        Using l_Dialogs As New Dialogs(Sub(f)
+                                           CType(Find(f, "TabControls"), TabControl).SelectedIndex = 1
+                                           Press(f, "CreateAOIBtn")
+                                       End Sub, Dialogs.Press("OK"), Sub(f) Press(f, "CancelBtn"))
+            Click(New UAOCmdXYAOI())
+            Assert.Equal({BLanguageManager.GetInstance().GetValue("AOIfromXYTabPolygonPointsNumberError")}, l_Dialogs.Messages)
+            Assert.Empty(l_Dialogs.Unexpected)
+        End Using
+        Assert.False(BActiveAOIManager.GetInstance().AOIisSet)
+    End Sub
+
+    <Fact>
+    Public Sub ExactlyOneSelectedPolygonBecomesTheAOI()
+        Dim l_Class As IFeatureClass = New DFeatureClassManager().Create(Path.Combine(TestEnvironment.Home, "results.gdb"), "Footprints")
+        For Each l_West In {20, 30}
+            Dim l_Shape As New PolygonClass()
+            For i = 0 To 3
+                l_Shape.AddPoint(New PointClass With {.X = l_West + i \ 2, .Y = 10 + If(i = 1 OrElse i = 2, 1, 0)})
+            Next
+            Dim l_Row = CType(CType(l_Class, ITable).CreateRow(), IFeature)
+            l_Row.Shape = l_Shape
+            l_Row.Store()
+        Next
+        Dim l_Layer As New FeatureLayer With {.Name = "Results", .FeatureClass = l_Class}
+        Map.AddLayer(l_Layer)
+        Dim l_Selected = CType(l_Layer.SelectionSet, SelectionSet).OIDs
+        Using l_Dialogs As New Dialogs(Dialogs.Press("OK"), Dialogs.Press("OK"))
+            Click(New UAOCmdFeatureToAOI())
+            l_Selected.AddRange({1, 2})
+            Click(New UAOCmdFeatureToAOI())
+            Assert.Equal({"noSelectedFeature", "moreThanOneSelectedFeature"}.Select(Function(k) BLanguageManager.GetInstance().GetValue(k)), l_Dialogs.Messages)
+            Assert.False(BActiveAOIManager.GetInstance().AOIisSet)
+            l_Selected.Remove(1)
+            Click(New UAOCmdFeatureToAOI())
+            Assert.Empty(l_Dialogs.Unexpected)
+        End Using
+        AssertAOI(30, 10, 31, 11)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomingBringsTheViewBackToTheAOI()
+        Draw(New UAOCmdDrawRectAOI(), 10, 40, 12, 42)
+        Map.Extent.PutCoords(-180, -90, 180, 90)
+        Click(New UAOCmdZoomToAOI())
+        AssertAOI(10, 40, 12, 42)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingEmptiesTheAOIAndZoomThenDoesNothing()
+        Draw(New UAOCmdDrawRectAOI(), 10, 40, 12, 42)
+        Dim l_Class As IFeatureClass = CType(UAOMapServices.GetLayer(Document, "AOI"), IFeatureLayer).FeatureClass
+        Click(New UAOCmdDeleteAOI())
+        Assert.Equal(0, CType(l_Class, ITable).RowCount(Nothing))
+        Assert.Null(UAOMapServices.GetLayerRecursive(Document, "AOI"))
+        Assert.False(BActiveAOIManager.GetInstance().AOIisSet)
+        Map.Extent.PutCoords(-180, -90, 180, 90)
+        Click(New UAOCmdZoomToAOI())
+        Assert.Equal(360.0, Map.Extent.Width)
+    End Sub
+
+    ''' <summary>Each refused shape gives its message and stores nothing.</summary>
+    <Theory>
+    <InlineData("checkGeomAreaTooSmall")>
+    <InlineData("checkGeomAreaTooBig")>
+    <InlineData("checkGeomSelfIntersect")>
+    <InlineData("checkGeomTooManyPoints")>
+    <InlineData("checkMapSpatialReferenceNotOK")>
+    Public Sub ARefusedShapeGivesItsMessage(ByVal p_Key As String)
+        Using l_Dialogs As New Dialogs(Dialogs.Press("OK"))
+            Select Case p_Key
+                Case "checkGeomAreaTooSmall" : Draw(New UAOCmdDrawRectAOI(), 10, 40, 10.001, 40.001)
+                Case "checkGeomAreaTooBig" : Draw(New UAOCmdDrawRectAOI(), 0, 0, 80, 80)
+                Case "checkGeomSelfIntersect" : Draw(New UAOCmdDrawPolyAOI(), 0, 0, 2, 2, 2, 0, 0, 2)
+                Case "checkGeomTooManyPoints" : Draw(New UAOCmdDrawPolyAOI(), Enumerable.Range(0, 2002).Select(Function(i) If(i Mod 2 = 0, Math.Cos(i * Math.PI / 1001), Math.Sin((i - 1) * Math.PI / 1001))).ToArray())
+                Case Else
+                    Map.SpatialReference = New ProjectedCoordinateSystem()
+                    Draw(New UAOCmdDrawRectAOI(), 10, 40, 12, 42)
+            End Select
+            Assert.Equal({BLanguageManager.GetInstance().GetValue(p_Key)}, l_Dialogs.Messages)
+        End Using
+        Assert.False(BActiveAOIManager.GetInstance().AOIisSet)
+        Assert.Null(BActiveAOIManager.GetInstance().GetGeometry())
+        Assert.Null(UAOMapServices.GetLayer(Document, "AOI"))
+    End Sub
+
+End Class
