@@ -7,8 +7,9 @@ if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command
 fi
 dotnet build ArcMapPlugin.sln || exit 1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-# Backslash paths of the code (MONO_IOMAP); explorer.exe is the stand-in in stubs/Desktop.
-export MONO_IOMAP=all PATH="$PWD/stubs/Desktop:$PATH"
+# Backslash paths of the code (MONO_IOMAP); explorer.exe is the stand-in in stubs/Desktop, and the
+# tests record what is handed to the desktop (tests/Desktop/xdg-open).
+export MONO_IOMAP=all PATH="$PWD/tests/Desktop:$PWD/stubs/Desktop:$PATH"
 passed=0; failed=0; ran=0
 for dll in tests/bin/Debug/net48/Tests.dll; do
   out=$(xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none 2>&1); rc=$?

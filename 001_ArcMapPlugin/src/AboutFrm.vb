@@ -21,7 +21,7 @@ Public Class AboutFrm
     Private Sub ContactUsLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles ContactUsLinkLabel.LinkClicked
         ' The contact address comes from the language texts, so each language can open its own
         ' page.
-        Process.Start(BLanguageManager.GetInstance().GetValue("AboutFrmContactUsLinkLabelUrl"))
+        FileUtils.OpenWithDesktop(BLanguageManager.GetInstance().GetValue("AboutFrmContactUsLinkLabelUrl"))
     End Sub
 
 End Class

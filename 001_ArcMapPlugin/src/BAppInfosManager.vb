@@ -157,7 +157,7 @@ Public Class BAppInfosManager
 
     Private Sub InstallNewVersion(ByVal bockRunningPlugin_ As Object)
         Me.IsAnInstallationRunning = bockRunningPlugin_
-        System.Diagnostics.Process.Start(BAppInfosManager.GetInstance().getNewestAppInfos.GetInstallerUrl(Nothing))
+        FileUtils.OpenWithDesktop(BAppInfosManager.GetInstance().getNewestAppInfos.GetInstallerUrl(Nothing))
     End Sub
 
     Public Function getRunningAppInfos() As IBAppInfos Implements IBAppInfosManager.getRunningAppInfos

@@ -42,6 +42,19 @@ Public Class FileUtils
     End Function
 
     ''' <summary>
+    ''' Hands a file or URL to the desktop, which opens it with its program, as Process.Start does
+    ''' on Windows; Mono's shell execute does not reach the desktop's opener, xdg-open, so it is
+    ''' started directly there.
+    ''' </summary>
+    Public Shared Sub OpenWithDesktop(ByVal p_Target As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & p_Target & """")
+        Else
+            Process.Start(p_Target)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Zips one file
     ''' </summary>
     ''' <param name="FilePathToZip">Path of the file to zip</param>

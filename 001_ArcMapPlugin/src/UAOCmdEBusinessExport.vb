@@ -262,11 +262,7 @@ Public Class UAOCmdEBusinessExport
                 csvFilePath = BExportScenesManager.GetInstance().ExportScenesAs(exportScenes, "CSV", m_FrmCSVExport.OutputDirTextBox.Text)
                 ' The file URL hands the file to the shell, which opens it with the application
                 ' associated with the file type.
-                ' Where no program opens a file URL (Mono outside Windows), the list stays written, unopened.
-                Try
-                    Process.Start("file:///" & csvFilePath)
-                Catch ex As System.ComponentModel.Win32Exception
-                End Try
+                FileUtils.OpenWithDesktop("file:///" & csvFilePath)
             End If
         End If
     End Sub

@@ -302,11 +302,7 @@ Public Class UAOCmdHTMLExport
             '...en mode HTML
             Dim l_ResultFile As String = BExportScenesManager.GetInstance().ExportScenesAs(l_Exporter, "HTML", m_FrmHTMLExport.OutputDirTextBox.Text)
 
-            ' Where no program opens a file URL (Mono outside Windows), the report stays written, unopened.
-            Try
-                Process.Start("file:///" + l_ResultFile)
-            Catch ex As System.ComponentModel.Win32Exception
-            End Try
+            FileUtils.OpenWithDesktop("file:///" + l_ResultFile)
 
         End If
     End Sub

@@ -150,10 +150,10 @@ Public Class UAOCmdHelp
 
     ''' <summary>
     ''' The URL comes from the language file, so each language can point to its own help page.
-    ''' Process.Start hands the URL to the shell, which opens it in the default browser.
+    ''' The URL is handed to the desktop, which opens it in the default browser.
     ''' </summary>
     Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClick
-        Process.Start(BLanguageManager.GetInstance().GetValue("OnLineHelpURL"))
+        FileUtils.OpenWithDesktop(BLanguageManager.GetInstance().GetValue("OnLineHelpURL"))
     End Sub
 
     Public Overridable Sub OnCreate(ByVal hook As Object) Implements ESRI.ArcGIS.SystemUI.ICommand.OnCreate
