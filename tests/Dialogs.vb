@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Answers the modal forms and message boxes that a job opens, in the order given, as the user
 ''' would: a timer of the test's thread runs inside their modal loops. A form that no answer is
-''' left for is closed and listed in Unexpected.
+''' left for, or whose answer fails, is closed and listed in Unexpected.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -23,7 +23,17 @@ Public Class Dialogs
 
     ''' <summary>Clicks the button whose text is p_Text (OK, Yes, No... of a message box).</summary>
     Public Shared Function Press(ByVal p_Text As String) As Action(Of Form)
-        Return Sub(f) Controls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = p_Text).PerformClick()
+        Return Sub(f)
+                   Dim l_Button As Button = Controls(f).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = p_Text)
+                   If l_Button Is Nothing Then Throw New InvalidOperationException("no button " & p_Text)
+                   l_Button.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>The form's title, message and buttons ("-" before a disabled one), to tell which form it was.</summary>
+    Private Shared Function Describe(ByVal p_Form As Form, ByVal p_Message As FieldInfo) As String
+        Return p_Form.Text & If(p_Message Is Nothing, "", ": " & CStr(p_Message.GetValue(p_Form))) & " [" &
+            String.Join(", ", Controls(p_Form).OfType(Of Button).Select(Function(b) If(b.Enabled, "", "-") & b.Text)) & "]"
     End Function
 
     ''' <summary>The form's controls, nested ones included.</summary>
@@ -37,12 +47,13 @@ Public Class Dialogs
             If Not (l_Form.Visible AndAlso l_Form.Modal AndAlso m_Seen.Add(l_Form)) Then Continue For
             Dim l_Text As FieldInfo = l_Form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If l_Text IsNot Nothing Then Messages.Add(CStr(l_Text.GetValue(l_Form)))
-            If m_Answers.Count = 0 Then
-                Unexpected.Add(l_Form.Text & If(l_Text Is Nothing, "", ": " & Messages.Last()))
-                l_Form.Close()
-            Else
+            Try
+                If m_Answers.Count = 0 Then Throw New InvalidOperationException("no answer left")
                 m_Answers.Dequeue()(l_Form)
-            End If
+            Catch ex As Exception ' the form is closed so that the job goes on and the test fails cleanly
+                Unexpected.Add(ex.Message & ": " & Describe(l_Form, l_Text))
+                l_Form.Close()
+            End Try
         Next
     End Sub
 

@@ -29,11 +29,7 @@ Public Class ExportTests
     Private Function Search(Optional ByVal p_Grouped As Boolean = True) As String
         TestEnvironment.Prepare()
         Call New UAOExtension().Startup(m_Application)
-        Dim l_Suffix As String = Date.Now.ToString("yyyyMMdd HHmmss")
-        While Directory.Exists(Path.Combine(TestEnvironment.StorageDirectory, l_Suffix)) ' one result folder a second, as Go makes them
-            Threading.Thread.Sleep(100)
-            l_Suffix = Date.Now.ToString("yyyyMMdd HHmmss")
-        End While
+        Dim l_Suffix As String = TestEnvironment.NewSecond()
         Dim l_Folder As String = Directory.CreateDirectory(Path.Combine(TestEnvironment.StorageDirectory, l_Suffix)).FullName
         Dim l_Gdb As String = Path.Combine(l_Folder, l_Suffix & ".gdb")
         With BSearchManager.GetInstance().Criterias

@@ -19,9 +19,10 @@ Public Class SearchTests
     Private Const k_Id5 As String = "DS_PHR1A_000000000000005_KIR_PAN_E001N43_001_00005"
     Private Const k_Id9 As String = "SPOT7_PAN_TLS_0000009"
 
-    ''' <summary>The host: the application with the extension started and enabled.</summary>
+    ''' <summary>The host: the application with the extension started and enabled, in a second with no search yet.</summary>
     Private Shared Function Host() As MxApplication
         TestEnvironment.Prepare()
+        TestEnvironment.NewSecond()
         Dim l_App As New MxApplication()
         Dim l_Extension As New UAOExtension()
         l_Extension.Startup(l_App)
@@ -211,7 +212,7 @@ Public Class SearchTests
         For Each l_Color In {"PANCHROMATIC", "MULTISPECTRAL"}
             Using l_Dialogs As New Dialogs(Fill(0, p_Color:=l_Color))
                 Search(l_App).OnClick()
-                Threading.Thread.Sleep(1000)
+                TestEnvironment.NewSecond()
                 l_Go.OnClick()
                 Assert.Empty(l_Dialogs.Unexpected)
             End Using

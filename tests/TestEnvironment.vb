@@ -65,6 +65,18 @@ Public Module TestEnvironment
         m_Servers.ForEach(Sub(p) If Not p.HasExited Then p.Kill())
     End Sub
 
+    ''' <summary>
+    ''' Waits for a second that has no result folder yet and returns its name: the plug-in names a
+    ''' search's folder and geodatabase by the second, so a search in the second of another adds to its results.
+    ''' </summary>
+    Public Function NewSecond() As String
+        NewSecond = Date.Now.ToString("yyyyMMdd HHmmss")
+        While Directory.Exists(Path.Combine(StorageDirectory, NewSecond))
+            Threading.Thread.Sleep(100)
+            NewSecond = Date.Now.ToString("yyyyMMdd HHmmss")
+        End While
+    End Function
+
     Public Function FreePort() As Integer
         Dim l_Listener As New TcpListener(IPAddress.Loopback, 0)
         l_Listener.Start()
