@@ -82,14 +82,6 @@ Namespace ESRI.ArcGIS.ArcMapUI
         Public Sub RaiseNewDocument()
             RaiseEvent NewDocument()
         End Sub
-
-        Public Sub RaiseOnContextMenu(x As Integer, y As Integer)
-            RaiseEvent OnContextMenu(x, y)
-        End Sub
-
-        Public Sub RaiseOpenDocument()
-            RaiseEvent OpenDocument()
-        End Sub
     End Class
 
 End Namespace
