@@ -26,4 +26,4 @@ fi
 # slash, a path Mono maps) and its work files under TEMP, with
 # backslash paths (MONO_IOMAP); explorer.exe is the stand-in in stubs/Desktop.
 export MONO_IOMAP=all HOMEDRIVE="" HOMEPATH="${HOME#/}" TEMP="${TMPDIR:-/tmp}" PATH="$root/stubs/Desktop:$PATH"
-if [ -n "${DISPLAY:-}" ]; then mono "$host"; else xvfb-run -a mono "$host"; fi
+if [ -n "${DISPLAY:-}" ]; then mono "$host"; else env --default-signal xvfb-run -a mono "$host"; fi

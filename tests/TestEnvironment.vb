@@ -49,6 +49,8 @@ Public Module TestEnvironment
     Public Function StartServer(ByVal p_Port As Integer, ParamArray p_Arguments As String()) As Process
         Dim l_Server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(PluginFolder, "CatalogServer.exe") & """ " & p_Port & " " & String.Join(" ", p_Arguments)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         m_Servers.Add(l_Server)
+        l_Server.BeginOutputReadLine() ' read, so that a full pipe never stops the server
+        l_Server.BeginErrorReadLine()
         For l_Try As Integer = 1 To 100
             Try
                 Using l_Client As New TcpClient("127.0.0.1", p_Port)
