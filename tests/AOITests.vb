@@ -52,16 +52,8 @@ Public Class AOITests
         p_Command.OnClick()
     End Sub
 
-    ''' <summary>The control reached through the given names, each nested in the one before.</summary>
-    Private Shared Function Find(ByVal p_Parent As Control, ByVal ParamArray p_Names As String()) As Control
-        For Each l_Name In p_Names
-            p_Parent = Dialogs.Controls(p_Parent).First(Function(c) c.Name = l_Name)
-        Next
-        Return p_Parent
-    End Function
-
     Private Shared Sub Press(ByVal p_Form As Form, ByVal p_Button As String)
-        CType(Find(p_Form, p_Button), Button).PerformClick()
+        Dialogs.Find(Of Button)(p_Form, p_Button).PerformClick()
     End Sub
 
     ''' <summary>Area in km² of a longitude/latitude box on the authalic sphere.</summary>
@@ -77,19 +69,9 @@ Public Class AOITests
         If p_Km2 = 0 Then p_Km2 = BoxKm2(p_West, p_South, p_East, p_North)
         Assert.InRange(CDbl(l_Feature.Value(l_Feature.Fields.FindField("AOI_SqKm"))), p_Km2 * 0.99, p_Km2 * 1.01)
         Dim l_Width = (p_East - p_West) / 4, l_Height = (p_North - p_South) / 4
-        Assert.Equal({p_West - l_Width, p_South - l_Height, p_East + l_Width, p_North + l_Height}, {Map.Extent.XMin, Map.Extent.YMin, Map.Extent.XMax, Map.Extent.YMax}, New RoundedComparer())
+        Assert.Equal({p_West - l_Width, p_South - l_Height, p_East + l_Width, p_North + l_Height}, {Map.Extent.XMin, Map.Extent.YMin, Map.Extent.XMax, Map.Extent.YMax}, Function(x, y) Math.Abs(x - y) < 0.000001)
         Assert.True(BActiveAOIManager.GetInstance().AOIisSet)
     End Sub
-
-    Private Class RoundedComparer
-        Implements IEqualityComparer(Of Double)
-        Public Overloads Function Equals(ByVal x As Double, ByVal y As Double) As Boolean Implements IEqualityComparer(Of Double).Equals
-            Return Math.Abs(x - y) < 0.000001
-        End Function
-        Public Overloads Function GetHashCode(ByVal obj As Double) As Integer Implements IEqualityComparer(Of Double).GetHashCode
-            Return 0
-        End Function
-    End Class
 
     <Fact>
     Public Sub DrawingARectangleMakesTheAOI()
@@ -106,7 +88,7 @@ Public Class AOITests
     <Fact>
     Public Sub ClickingAPointWithARadiusMakesTheAOI()
         Using l_Dialogs As New Dialogs(Sub(f)
-                                           Find(f, "DblPointRadius").Text = "10"
+                                           Dialogs.Find(Of Control)(f, "DblPointRadius").Text = "10"
                                            Press(f, "CreateAOIBtn")
                                        End Sub)
             Draw(New UAOCmdDrawPointAOI(), 5, 45)
@@ -126,20 +108,20 @@ Public Class AOITests
     <InlineData(2)>
     Public Sub TypedCoordinatesMakeTheAOI(ByVal p_Tab As Integer)
         Using l_Dialogs As New Dialogs(Sub(f)
-                                           CType(Find(f, "TabControls"), TabControl).SelectedIndex = p_Tab
+                                           Dialogs.Find(Of TabControl)(f, "TabControls").SelectedIndex = p_Tab
                                            Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", "42", "10", "RectBottomRightLatLngGeoCoordinate", "40", "12", "PointLatLngGeoCoordinate", "45", "5"}
                                            For i = 0 To 6 Step 3
-                                               Find(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
-                                               Find(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 2)
+                                               Dialogs.Find(Of Control)(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
+                                               Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 2)
                                            Next
-                                           Find(f, "DblPointRadius").Text = "10"
-                                           Dim l_Grid = CType(Find(f, "PolygonDataGrid"), DataGridView)
+                                           Dialogs.Find(Of Control)(f, "DblPointRadius").Text = "10"
+                                           Dim l_Grid = Dialogs.Find(Of DataGridView)(f, "PolygonDataGrid")
                                            l_Grid.RowCount = 5
                                            Dim l_Points = {40, 10, 40.515625, 10, 40.515625, 11, 40, 11}
                                            For i = 0 To 7
                                                l_Grid.Rows(i \ 2).Cells(i Mod 2).Value = l_Points(i)
                                            Next
-                                           CType(Find(f, "dmsRadBtn"), RadioButton).Checked = (p_Tab = 1)
+                                           Dialogs.Find(Of RadioButton)(f, "dmsRadBtn").Checked = (p_Tab = 1)
                                            Press(f, "CreateAOIBtn")
                                        End Sub)
             Click(New UAOCmdXYAOI())
@@ -156,7 +138,7 @@ Public Class AOITests
     <Fact>
     Public Sub APolygonOfTwoPointsIsRefusedAndTheDialogShownAgain()
         Using l_Dialogs As New Dialogs(Sub(f)
-                                           CType(Find(f, "TabControls"), TabControl).SelectedIndex = 1
+                                           Dialogs.Find(Of TabControl)(f, "TabControls").SelectedIndex = 1
                                            Press(f, "CreateAOIBtn")
                                        End Sub, Dialogs.Press("OK"), Sub(f) Press(f, "CancelBtn"))
             Click(New UAOCmdXYAOI())

@@ -36,6 +36,14 @@ Public Class Dialogs
             String.Join(", ", Controls(p_Form).OfType(Of Button).Select(Function(b) If(b.Enabled, "", "-") & b.Text)) & "]"
     End Function
 
+    ''' <summary>The control reached through the given names, each nested in the one before.</summary>
+    Public Shared Function Find(Of T As Control)(ByVal p_Parent As Control, ByVal ParamArray p_Names As String()) As T
+        For Each l_Name In p_Names
+            p_Parent = Controls(p_Parent).First(Function(c) c.Name = l_Name)
+        Next
+        Return CType(p_Parent, T)
+    End Function
+
     ''' <summary>The form's controls, nested ones included.</summary>
     Public Shared Function Controls(ByVal p_Parent As Control) As IEnumerable(Of Control)
         Return p_Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))

@@ -58,7 +58,7 @@ Public Class ExportTests
         Return Sub(f)
                    Dim l_Controls As List(Of Control) = Dialogs.Controls(f).ToList()
                    l_Controls.OfType(Of ComboBox).First().SelectedItem = p_Layer
-                   If p_Folder IsNot Nothing Then l_Controls.First(Function(c) c.Name = "OutputDirTextBox").Text = p_Folder
+                   If p_Folder IsNot Nothing Then Dialogs.Find(Of TextBox)(f, "OutputDirTextBox").Text = p_Folder
                    l_Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
                End Sub
     End Function
@@ -144,7 +144,7 @@ Public Class ExportTests
         Assert.Contains("<west>1.04</west>", l_Kml)
         Assert.DoesNotContain("@@", l_Kml)
         Assert.DoesNotContain("SPOTSatelliteNumber", l_Kml)
-        Assert.Contains("/select, " & l_Kmz, File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("TEMP"), "explorer.log")))
+        Assert.True(TestEnvironment.Logged("explorer.log", "/select, " & l_Kmz))
     End Sub
 
     <Fact>
@@ -152,9 +152,11 @@ Public Class ExportTests
         Dim l_Layer As String = Search()
         Dim l_Folder As String = NewFolder()
         Run(New UAOCmdEBusinessExport(), Choose(l_Layer, l_Folder))
-        Dim l_Lines As String() = File.ReadAllLines(Path.Combine(l_Folder, "Res" & l_Layer.Replace(" ", "") & ".csv"))
+        Dim l_Csv As String = Path.Combine(l_Folder, "Res" & l_Layer.Replace(" ", "") & ".csv")
+        Dim l_Lines As String() = File.ReadAllLines(l_Csv)
         Assert.Equal(String.Join(vbTab, {"43.3 1.2", "43.3 1.6", "43.7 1.6", "43.7 1.2"}), l_Lines(0))
         Assert.Equal(k_Ids.OrderBy(Function(i) i), l_Lines.Skip(1).OrderBy(Function(i) i))
+        Assert.True(TestEnvironment.Logged("xdg-open.log", "file:///" & l_Csv))
     End Sub
 
     ''' <summary>Each export with no result layer to choose, then with a result layer and a missing folder.</summary>

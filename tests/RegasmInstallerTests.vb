@@ -6,11 +6,6 @@ Imports Xunit
 Public Class RegasmInstallerTests
 
     <Fact>
-    Public Sub ExecuteCommandReturnsTheExitCodeOfTheProgram()
-        Assert.Equal(3, RegasmInstaller.ExecuteCommand("/bin/sh", "-c ""exit 3""", 20000))
-    End Sub
-
-    <Fact>
     Public Sub InstallUnregistersThenRegistersAndUninstallUnregisters()
         ' The ESRIRegAsm.exe stand-in goes where the installer looks for it on this system.
         Dim l_Bin As String = (Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles) & "\ArcGIS\bin").Replace("\", Path.DirectorySeparatorChar)

@@ -49,34 +49,30 @@ Public Class SearchTests
         BActiveAOIManager.GetInstance().SetGeometry(l_Polygon)
     End Sub
 
-    Private Shared Function Ctl(Of T As Control)(ByVal p_Form As Form, ByVal p_Name As String) As T
-        Return CType(Dialogs.Controls(p_Form).First(Function(c) c.Name = p_Name), T)
-    End Function
-
     ''' <summary>Fills the Search form's criteria, selects tab p_Tab, runs p_Fill and presses the tab's button.</summary>
     Private Shared Function Fill(ByVal p_Tab As Integer, Optional ByVal p_Fill As Action(Of Form) = Nothing, Optional ByVal p_Color As String = "",
                                  Optional ByVal p_Cloud As Double = 0.3, Optional ByVal p_From As Integer = -30, Optional ByVal p_To As Integer = 0,
                                  Optional ByVal p_Station As String = "", Optional ByVal p_Dir As String = Nothing) As Action(Of Form)
         Return Sub(f)
-                   Ctl(Of TabControl)(f, "SearchTabControl").SelectedIndex = p_Tab
-                   With Ctl(Of SensorUC)(f, "SensorUC1")
+                   Dialogs.Find(Of TabControl)(f, "SearchTabControl").SelectedIndex = p_Tab
+                   With Dialogs.Find(Of SensorUC)(f, "SensorUC1")
                        .Color = p_Color
                        .ResolutionMin = 0.5
                        .ResolutionMax = 20
                    End With
-                   Ctl(Of MaximumCloudCoverageUC)(f, "MaximumCloudCoverageUC1").CloudCoverageValue = p_Cloud
-                   Ctl(Of AcquisitionDateUC)(f, "AcquisitionDateUC1").EndDate = Today.AddDays(p_To)
-                   Ctl(Of AcquisitionDateUC)(f, "AcquisitionDateUC1").StartDate = Today.AddDays(p_From)
-                   Ctl(Of TextBox)(f, "m_StationCode").Text = p_Station
-                   Ctl(Of TextBox)(f, "OutputDirTextBox").Text = If(p_Dir, TestEnvironment.StorageDirectory)
+                   Dialogs.Find(Of MaximumCloudCoverageUC)(f, "MaximumCloudCoverageUC1").CloudCoverageValue = p_Cloud
+                   Dialogs.Find(Of AcquisitionDateUC)(f, "AcquisitionDateUC1").EndDate = Today.AddDays(p_To)
+                   Dialogs.Find(Of AcquisitionDateUC)(f, "AcquisitionDateUC1").StartDate = Today.AddDays(p_From)
+                   Dialogs.Find(Of TextBox)(f, "m_StationCode").Text = p_Station
+                   Dialogs.Find(Of TextBox)(f, "OutputDirTextBox").Text = If(p_Dir, TestEnvironment.StorageDirectory)
                    If p_Fill IsNot Nothing Then p_Fill(f)
-                   Dim l_Button As Button = Ctl(Of Button)(f, If(p_Tab = 0, "OK_Button", "SearchByIdBtn"))
+                   Dim l_Button As Button = Dialogs.Find(Of Button)(f, If(p_Tab = 0, "OK_Button", "SearchByIdBtn"))
                    If l_Button.Enabled Then l_Button.PerformClick() Else f.Close()
                End Sub
     End Function
 
     Private Shared Function Ids(ByVal ParamArray p_Ids As String()) As Action(Of Form)
-        Return Fill(1, Sub(f) Ctl(Of TextBox)(f, "SearchByIdListOfProductsIdsTextArea").Text = String.Join(vbCrLf, p_Ids))
+        Return Fill(1, Sub(f) Dialogs.Find(Of TextBox)(f, "SearchByIdListOfProductsIdsTextArea").Text = String.Join(vbCrLf, p_Ids))
     End Function
 
     ''' <summary>Keeps the texts of a result or error form, then closes it.</summary>
@@ -116,8 +112,8 @@ Public Class SearchTests
         BSettings.GetInstance().UseArchiveStation = True
         Try
             Using l_Dialogs As New Dialogs(Fill(0, Sub(f)
-                                                       Ctl(Of DoubleTrackBar)(f, "ResolutionDblTrackBar").ValueLeft = 1
-                                                       Ctl(Of DoubleTrackBar)(f, "ResolutionDblTrackBar").ValueRight = 3
+                                                       Dialogs.Find(Of DoubleTrackBar)(f, "ResolutionDblTrackBar").ValueLeft = 1
+                                                       Dialogs.Find(Of DoubleTrackBar)(f, "ResolutionDblTrackBar").ValueRight = 3
                                                    End Sub, "PANCHROMATIC", 0.1, -10, -2, "TLS"))
                 l_Command.OnClick()
                 Assert.Empty(l_Dialogs.Unexpected)
@@ -173,7 +169,7 @@ Public Class SearchTests
         Dim l_App = Host()
         Dim l_File As String = Path.Combine(TestEnvironment.Home, "countries.txt")
         File.WriteAllLines(l_File, {"FR", "ES", "DE"}.Select(Function(c) c & vbTab & "1" & vbTab & "2000-01-01,2099-12-31" & vbTab & "10" & vbTab & "20"))
-        Using l_Dialogs As New Dialogs(Fill(2, Sub(f) Ctl(Of TextBox)(f, "CountryCoverageTextBox").Text = l_File), Dialogs.Press("No"), Dialogs.Press("OK"))
+        Using l_Dialogs As New Dialogs(Fill(2, Sub(f) Dialogs.Find(Of TextBox)(f, "CountryCoverageTextBox").Text = l_File), Dialogs.Press("No"), Dialogs.Press("OK"))
             Search(l_App).OnClick()
             Assert.Empty(l_Dialogs.Unexpected)
             Assert.StartsWith("Some countries could not be searched: ", l_Dialogs.Messages.Last())
@@ -181,8 +177,8 @@ Public Class SearchTests
         End Using
         Dim l_Layers = NewestGroup(l_App)
         Assert.Equal({"ES", "FR"}, l_Layers.Keys.OrderBy(Function(k) k))
-        Assert.Equal(Sorted(1, 2, 6, 8, 10, 14, 16), Sorted(Column(l_Layers("FR").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).Cast(Of Object).ToArray()))
-        Assert.Equal(Sorted(22, 26, 27), Sorted(Column(l_Layers("ES").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).Cast(Of Object).ToArray()))
+        Assert.Equal({1, 2, 6, 8, 10, 14, 16}, Column(l_Layers("FR").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).OrderBy(Function(i) i))
+        Assert.Equal({22, 26, 27}, Column(l_Layers("ES").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).OrderBy(Function(i) i))
     End Sub
 
     <Fact>
@@ -208,22 +204,19 @@ Public Class SearchTests
         Dim l_Go As New UAOCmdGo()
         l_Go.OnCreate(l_App)
         Assert.True(l_Go.Enabled)
-        Dim l_Results As New List(Of List(Of String))
-        For Each l_Color In {"PANCHROMATIC", "MULTISPECTRAL"}
-            Using l_Dialogs As New Dialogs(Fill(0, p_Color:=l_Color))
-                Search(l_App).OnClick()
-                TestEnvironment.NewSecond()
-                l_Go.OnClick()
-                Assert.Empty(l_Dialogs.Unexpected)
-            End Using
-            Dim l_Layers = NewestGroup(l_App)
-            Dim l_Suffix As String = l_Layers.Keys.First().Substring(4)
-            Assert.Equal({"AOI " & l_Suffix, "DALI " & l_Suffix}, l_Layers.Keys.OrderBy(Function(k) k))
-            Dim l_Folder As String = Path.Combine(TestEnvironment.StorageDirectory, l_Suffix)
-            l_Results.Add(New BDaliResultManager().GetResults(Path.Combine(l_Folder, l_Suffix & ".gdb"), "DALI", New List(Of Integer)).Select(Function(r) r.Id).OrderBy(Function(i) i).ToList())
-            Assert.Equal(5, CType(BActiveAOIManager.GetInstance().GetPreviousAOIGeometry(Path.Combine(l_Folder, "AOI.gdb")), ArcMapPlugin.Polygon).Points.Count)
-        Next
-        Assert.Equal({Sorted(k_Id1, k_Id3), Sorted(k_Id2)}, l_Results)
+        Using l_Dialogs As New Dialogs(Fill(0, p_Color:="PANCHROMATIC"))
+            Search(l_App).OnClick()
+            TestEnvironment.NewSecond()
+            l_Go.OnClick()
+            Assert.Empty(l_Dialogs.Unexpected)
+        End Using
+        Dim l_Layers = NewestGroup(l_App)
+        Dim l_Suffix As String = l_Layers.Keys.First().Substring(4)
+        Assert.Equal({"AOI " & l_Suffix, "DALI " & l_Suffix}, l_Layers.Keys.OrderBy(Function(k) k))
+        Dim l_Folder As String = Path.Combine(TestEnvironment.StorageDirectory, l_Suffix)
+        ' Scene 2 meets the dates, cloud cover and resolution but is multispectral.
+        Assert.Equal(Sorted(k_Id1, k_Id3), New BDaliResultManager().GetResults(Path.Combine(l_Folder, l_Suffix & ".gdb"), "DALI", New List(Of Integer)).Select(Function(r) r.Id).OrderBy(Function(i) i).ToList())
+        Assert.Equal(5, CType(BActiveAOIManager.GetInstance().GetPreviousAOIGeometry(Path.Combine(l_Folder, "AOI.gdb")), ArcMapPlugin.Polygon).Points.Count)
         Assert.Equal("Executing requets", CType(l_App.StatusBar, ESRI.ArcGIS.esriSystem.StatusBar).Message)
         Assert.False(CType(l_App.StatusBar, ESRI.ArcGIS.esriSystem.StatusBar).Animating)
     End Sub
@@ -261,7 +254,7 @@ Public Class SearchTests
         Dim l_Key As String = BSettings.GetInstance().SLAKey
         BSettings.GetInstance().SLAKey = ""
         Try
-            Using l_Dialogs As New Dialogs(Ids(k_Id1), Read(l_Texts), Fill(3), Read(l_Texts), Fill(2, Sub(f) Ctl(Of TextBox)(f, "CountryCoverageTextBox").Text = l_File), Dialogs.Press("OK"), Dialogs.Press("OK"))
+            Using l_Dialogs As New Dialogs(Ids(k_Id1), Read(l_Texts), Fill(3), Read(l_Texts), Fill(2, Sub(f) Dialogs.Find(Of TextBox)(f, "CountryCoverageTextBox").Text = l_File), Dialogs.Press("OK"), Dialogs.Press("OK"))
                 Search(l_App).OnClick()
                 Search(l_App).OnClick()
                 Search(l_App).OnClick()

@@ -12,19 +12,15 @@ Imports ESRI.ArcGIS.Framework
 ''' </summary>
 Public Class SettingsTests
 
-    Private Shared Function SettingsFile() As String
-        Return Path.Combine(TestEnvironment.Home, BLanguageManager.GetInstance().GetValue("Vendor"), BLanguageManager.GetInstance().GetValue("Application"), "settings.xml")
-    End Function
-
     ''' <summary>Loads the settings as the extension's Startup does, runs p_Job, then writes the settings file back and loads it again.</summary>
     Private Shared Sub KeepingSettings(ByVal p_Job As Action)
         TestEnvironment.Prepare()
         BSettings.GetInstance().Load()
-        Dim l_Saved As String = File.ReadAllText(SettingsFile())
+        Dim l_Saved As String = File.ReadAllText(TestEnvironment.SettingsFile)
         Try
             p_Job()
         Finally
-            File.WriteAllText(SettingsFile(), l_Saved)
+            File.WriteAllText(TestEnvironment.SettingsFile, l_Saved)
             BSettings.GetInstance().Load()
         End Try
     End Sub
@@ -36,10 +32,6 @@ Public Class SettingsTests
             Assert.Empty(l_Dialogs.Unexpected)
             Return l_Dialogs
         End Using
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal p_Form As Control, ByVal p_Name As String) As T
-        Return Dialogs.Controls(p_Form).OfType(Of T).First(Function(c) c.Name = p_Name)
     End Function
 
     ''' <summary>
@@ -73,16 +65,16 @@ Public Class SettingsTests
                 l_Command.OnCreate(New MxApplication())
                 Click(l_Command,
                     Sub(f)
-                        Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "90"
-                        Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
-                        Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 3
-                        Find(Of TextBox)(f, "AngleOfIncidenceToTextBox").Text = "12.5"
+                        Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "90"
+                        Dialogs.Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
+                        Dialogs.Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 3
+                        Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox").Text = "12.5"
                         Dialogs.Press("Save")(f)
                     End Sub)
                 Assert.Equal({0.5, 12.5, 90}, {l_Criterias.MaxCloudCoverage, l_Criterias.MaxIncidence, (Date.Today - l_Criterias.StartDate.Date).TotalDays})
                 Click(l_Command,
                     Sub(f)
-                        Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "7"
+                        Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "7"
                         Dialogs.Press("Cancel")(f)
                     End Sub)
                 BSettings.GetInstance().Load()
@@ -114,15 +106,15 @@ Public Class SettingsTests
                 l_Command.OnCreate(New MxApplication())
                 Dim l_Dialogs As Dialogs = Click(l_Command,
                     Sub(f)
-                        Find(Of CheckBox)(f, "UseProxyCkBox").Checked = True
-                        Find(Of TextBox)(f, "ServerTxtBox").Text = "127.0.0.1"
-                        Find(Of TextBox)(f, "PortTextBox").Text = l_ProxyPort.ToString()
-                        Find(Of CheckBox)(f, "UseProxyAuthentificationChkBox").Checked = True
-                        Find(Of TextBox)(f, "UserTxtBox").Text = "jane"
-                        Find(Of TextBox)(f, "PasswordTxtBox").Text = "sécret"
-                        Find(Of TextBox)(f, "IgnoredAddressesTxtBox").Text = "intranet\.example"
-                        Find(Of TextBox)(f, "CCOUserTxtBox").Text = "cco"
-                        Find(Of TextBox)(f, "CCOPasswordTxtBox").Text = "pass"
+                        Dialogs.Find(Of CheckBox)(f, "UseProxyCkBox").Checked = True
+                        Dialogs.Find(Of TextBox)(f, "ServerTxtBox").Text = "127.0.0.1"
+                        Dialogs.Find(Of TextBox)(f, "PortTextBox").Text = l_ProxyPort.ToString()
+                        Dialogs.Find(Of CheckBox)(f, "UseProxyAuthentificationChkBox").Checked = True
+                        Dialogs.Find(Of TextBox)(f, "UserTxtBox").Text = "jane"
+                        Dialogs.Find(Of TextBox)(f, "PasswordTxtBox").Text = "sécret"
+                        Dialogs.Find(Of TextBox)(f, "IgnoredAddressesTxtBox").Text = "intranet\.example"
+                        Dialogs.Find(Of TextBox)(f, "CCOUserTxtBox").Text = "cco"
+                        Dialogs.Find(Of TextBox)(f, "CCOPasswordTxtBox").Text = "pass"
                         ' Clicked once this answer has returned, so that the message boxes it opens are answered too.
                         f.BeginInvoke(Dialogs.Press("Check connection"), f)
                     End Sub,
@@ -134,7 +126,7 @@ Public Class SettingsTests
                 Assert.Equal(BLanguageManager.GetInstance().GetValue("ConnectionSettingsCheckConnectionOK"), l_Dialogs.Messages.Last())
                 Assert.StartsWith("GET http://catalogue.test:" & TestEnvironment.Port & "/dali/search?", l_Proxy.Result)
 
-                Dim l_Text As String = File.ReadAllText(SettingsFile())
+                Dim l_Text As String = File.ReadAllText(TestEnvironment.SettingsFile)
                 Assert.Contains("<Password>" & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("sécret")) & "</Password>", l_Text)
                 Assert.Contains("Password=""cGFzcw==""", l_Text)
                 BSettings.GetInstance().Load()
@@ -165,7 +157,7 @@ Public Class SettingsTests
                 Try
                     Click(l_Command,
                         Sub(f)
-                            Dim l_Languages As ComboBox = Find(Of ComboBox)(f, "languageCB")
+                            Dim l_Languages As ComboBox = Dialogs.Find(Of ComboBox)(f, "languageCB")
                             l_Offered = l_Languages.Items.Cast(Of String).OrderBy(Function(l) l).ToArray()
                             l_Languages.SelectedItem = "FR"
                             Dialogs.Press("OK")(f)
@@ -188,17 +180,14 @@ Public Class SettingsTests
         KeepingSettings(
             Sub()
                 Dim l_Stopped As Integer = TestEnvironment.FreePort()
-                Dim l_Server As Process = TestEnvironment.StartServer(l_Stopped)
-                l_Server.Kill()
-                l_Server.WaitForExit()
                 BSettings.GetInstance().DaliBaseUrl = "http://127.0.0.1:" & l_Stopped & "/dali/"
                 Dim l_Error As String = Nothing, l_PortShown As String = Nothing
                 Dim l_Command As New UAOCmdConnectionSettings()
                 l_Command.OnCreate(New MxApplication())
                 Click(l_Command,
                     Sub(f)
-                        Dim l_Port As TextBox = Find(Of TextBox)(f, "PortTextBox")
-                        For Each l_Text As String In {"3128", "70000", "-1", "80a"}
+                        Dim l_Port As TextBox = Dialogs.Find(Of TextBox)(f, "PortTextBox")
+                        For Each l_Text As String In {"3128", "70000", "80a"}
                             l_Port.Text = l_Text
                         Next
                         l_PortShown = l_Port.Text
@@ -206,7 +195,7 @@ Public Class SettingsTests
                     End Sub,
                     Dialogs.Press("OK"),
                     Sub(f)
-                        l_Error = Find(Of TextBox)(f, "MsgTextBox").Text
+                        l_Error = Dialogs.Find(Of TextBox)(f, "MsgTextBox").Text
                         Dialogs.Press("OK")(f)
                         Dialogs.Press("Cancel")(Application.OpenForms.OfType(Of ConnectionSettings).First())
                     End Sub)

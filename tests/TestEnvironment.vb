@@ -12,6 +12,8 @@ Public Module TestEnvironment
     Public Home As String
     Public Port As Integer
     Public StorageDirectory As String
+    ''' <summary>The user's settings file, which the plug-in reads and writes.</summary>
+    Public SettingsFile As String
     Private m_Servers As New List(Of Process)
 
     Public Sub Prepare()
@@ -31,7 +33,8 @@ Public Module TestEnvironment
         ' The plug-in reads the server URLs from its default settings, the rest from the user's.
         Dim l_Default As String = Path.Combine(PluginFolder, "Ressources", "settings.xml")
         File.WriteAllText(l_Default, Text.RegularExpressions.Regex.Replace(File.ReadAllText(l_Default), "(127\.0\.0\.1(:|%3a))\d+", "${1}" & Port))
-        File.WriteAllText(Path.Combine(l_UserFolder, "settings.xml"), Text.RegularExpressions.Regex.Replace(File.ReadAllText(l_Default),
+        SettingsFile = Path.Combine(l_UserFolder, "settings.xml")
+        File.WriteAllText(SettingsFile, Text.RegularExpressions.Regex.Replace(File.ReadAllText(l_Default),
                           "<StorageDirectory>.*</StorageDirectory>", "<StorageDirectory>" & StorageDirectory & "</StorageDirectory>"))
         StartServer(Port)
         AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf StopServers
@@ -46,7 +49,7 @@ Public Module TestEnvironment
     End Property
 
     ''' <summary>Starts the catalogue stand-in on p_Port (with its version arguments) and waits until it answers.</summary>
-    Public Function StartServer(ByVal p_Port As Integer, ParamArray p_Arguments As String()) As Process
+    Public Sub StartServer(ByVal p_Port As Integer, ParamArray p_Arguments As String())
         Dim l_Server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(PluginFolder, "CatalogServer.exe") & """ " & p_Port & " " & String.Join(" ", p_Arguments)) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         m_Servers.Add(l_Server)
         l_Server.BeginOutputReadLine() ' read, so that a full pipe never stops the server
@@ -54,17 +57,18 @@ Public Module TestEnvironment
         For l_Try As Integer = 1 To 100
             Try
                 Using l_Client As New TcpClient("127.0.0.1", p_Port)
-                    Return l_Server
+                    Return
                 End Using
             Catch ex As SocketException
                 Threading.Thread.Sleep(100)
             End Try
         Next
         Throw New InvalidOperationException("The catalogue stand-in does not answer on port " & p_Port)
-    End Function
+    End Sub
 
     Private Sub StopServers(ByVal sender As Object, ByVal e As EventArgs)
         m_Servers.ForEach(Sub(p) If Not p.HasExited Then p.Kill())
+        If Directory.Exists(Home) Then Directory.Delete(Home, True)
     End Sub
 
     ''' <summary>
@@ -77,6 +81,19 @@ Public Module TestEnvironment
             Threading.Thread.Sleep(100)
             NewSecond = Date.Now.ToString("yyyyMMdd HHmmss")
         End While
+    End Function
+
+    ''' <summary>
+    ''' Whether the desktop stand-in's log p_Log (xdg-open.log, explorer.log) records p_Text: the
+    ''' plug-in does not wait for the programs it hands a file to, so the log is read until it does.
+    ''' </summary>
+    Public Function Logged(ByVal p_Log As String, ByVal p_Text As String) As Boolean
+        Dim l_File As String = Path.Combine(Environment.GetEnvironmentVariable("TEMP"), p_Log)
+        For l_Try As Integer = 1 To 50
+            If File.Exists(l_File) AndAlso File.ReadAllText(l_File).Contains(p_Text) Then Return True
+            Threading.Thread.Sleep(100)
+        Next
+        Return False
     End Function
 
     Public Function FreePort() As Integer
