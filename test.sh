@@ -2,8 +2,8 @@
 # Builds the whole solution and runs every test assembly under Mono; installs what is missing.
 set -uo pipefail
 cd "$(dirname "$0")"
-if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null || ! command -v xdg-open >/dev/null; then
-  apt-get update && apt-get install -y mono-complete xvfb xauth xdg-utils || exit 1
+if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null; then
+  apt-get update && apt-get install -y mono-complete xvfb xauth || exit 1
 fi
 dotnet build ArcMapPlugin.sln || exit 1
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)

@@ -1,8 +1,8 @@
 ' Stand-in for ArcMap (ArcGIS Desktop): the host window. It does ArcMap's part and no more: it creates
 ' the application, its document and focus map, the plug-in's extension, toolbar, menus and commands
 ' by name (as ArcMap does by ProgID), sets the extension's state from the Extensions check box, polls
-' Enabled, calls OnClick, hands the map's mouse events to the current tool, shows the status bar, and
-' raises the document events and Shutdown.
+' Enabled, calls OnClick, hands mouse presses on the map to the current tool, shows the status bar, and
+' raises the document's BeforeCloseDocument, and calls Shutdown.
 Imports System.Reflection
 
 Module Program
@@ -38,7 +38,6 @@ Public Class HostWindow
 
         Dim l_Menu As New MenuStrip()
         Dim l_File As New ToolStripMenuItem("File")
-        l_File.DropDownItems.Add("New", Nothing, Sub() NewDocument())
         l_File.DropDownItems.Add("Close", Nothing, Sub() CloseDocument())
         l_File.DropDownItems.Add("Exit", Nothing, Sub() Close())
         Dim l_Config As IExtensionConfig = CType(m_Extension, IExtensionConfig)
@@ -49,7 +48,7 @@ Public Class HostWindow
                                 End Sub
         Dim l_Customize As New ToolStripMenuItem("Customize")
         l_Customize.DropDownItems.Add(New ToolStripMenuItem("Extensions", Nothing, l_Box))
-        l_Menu.Items.AddRange({l_File, l_Customize, CommandsMenu()})
+        l_Menu.Items.AddRange({l_File, l_Customize})
 
         m_Bar = m_Plugin.CreateInstance("ArcMapPlugin.UAOToolBar")
         AddItems(m_Bar, m_ToolBar.Items)
@@ -115,7 +114,6 @@ Public Class HostWindow
     Private Function CommandImage(ByVal p_Command As ICommand) As Image
         Dim l_Handle As Integer = p_Command.Bitmap
         If l_Handle = 0 Then Return Nothing
-        If IntPtr.Size = 4 Then Return Image.FromHbitmap(New IntPtr(l_Handle))
         Return p_Command.GetType().GetField("m_hBitmap", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p_Command)
     End Function
 
@@ -128,25 +126,9 @@ Public Class HostWindow
         Next
     End Sub
 
-    ''' <summary>The plug-in's registered commands of category ArcMapPlugin, so that those on no bar can be run.</summary>
-    Private Function CommandsMenu() As ToolStripMenuItem
-        Dim l_Menu As New ToolStripMenuItem("Commands")
-        For Each l_Type As Type In m_Plugin.GetExportedTypes()
-            If GetType(ICommand).IsAssignableFrom(l_Type) AndAlso l_Type.GetMethods(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly).Any(Function(m) m.IsDefined(GetType(Runtime.InteropServices.ComRegisterFunctionAttribute), False)) Then
-                Dim l_Command As ICommand = Create(l_Type.FullName)
-                If l_Command.Category <> "ArcMapPlugin" Then Continue For
-                Dim l_Item As New ToolStripMenuItem(l_Command.Caption, CommandImage(l_Command), Sub() RunCommand(l_Command)) With {.ToolTipText = l_Command.Tooltip}
-                m_Items(l_Item) = l_Command
-                l_Menu.DropDownItems.Add(l_Item)
-            End If
-        Next
-        Return l_Menu
-    End Function
-
-    ''' <summary>A tool becomes the current tool (the previous one deactivated); every command is clicked.</summary>
+    ''' <summary>A tool becomes the current tool; every command is clicked.</summary>
     Private Sub RunCommand(ByVal p_Command As ICommand)
         If TypeOf p_Command Is ITool Then
-            If m_Map.Tool IsNot Nothing Then m_Map.Tool.Deactivate()
             m_Map.Tool = p_Command
         End If
         p_Command.OnClick()
@@ -173,16 +155,8 @@ Public Class HostWindow
     Private Sub CloseDocument()
         Dim l_Document As MxDocument = m_Application.Document
         l_Document.RaiseBeforeCloseDocument()
-        l_Document.RaiseCloseDocument()
         l_Document.FocusMap = New Map()
         m_Map.Tool = Nothing
-        l_Document.RaiseMapsChanged()
-        l_Document.RaiseActiveViewChanged()
-    End Sub
-
-    Private Sub NewDocument()
-        CloseDocument()
-        CType(m_Application.Document, MxDocument).RaiseNewDocument()
     End Sub
 
     ''' <summary>Exit: the document is closed, then the extension shut down.</summary>

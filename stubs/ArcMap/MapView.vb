@@ -126,11 +126,7 @@ Public Class MapView
         Do While l_Layer IsNot Nothing
             For Each l_Feature As Feature In Features(l_Layer)
                 Using l_Pen As New Pen(Color.DarkGreen, If(Selection(l_Layer).Contains(l_Feature.OID), 3, 1))
-                    If TypeOf l_Feature.Shape Is IPoint Then
-                        Dim l_At As Point = ToScreen(l_Feature.Shape)
-                        e.Graphics.DrawLine(l_Pen, l_At.X - 4, l_At.Y, l_At.X + 4, l_At.Y)
-                        e.Graphics.DrawLine(l_Pen, l_At.X, l_At.Y - 4, l_At.X, l_At.Y + 4)
-                    ElseIf TypeOf l_Feature.Shape Is IPointCollection Then
+                    If TypeOf l_Feature.Shape Is IPointCollection Then
                         Dim l_Points As IPointCollection = l_Feature.Shape
                         Dim l_Ring As New List(Of IPoint)
                         For i As Integer = 0 To l_Points.PointCount - 1
@@ -175,10 +171,6 @@ Public Class MapView
         Return CInt(e.Button) >> 20
     End Function
 
-    Private Shared Function Shift() As Integer
-        Return CInt(ModifierKeys) >> 16
-    End Function
-
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         If m_Tracking Is Nothing Then m_Down = e.Location
         If m_Tracking IsNot Nothing AndAlso e.Button = MouseButtons.Right Then
@@ -187,34 +179,24 @@ Public Class MapView
         ElseIf m_Tracking = "Polygon" AndAlso m_Track.Last() <> e.Location Then
             m_Track.Add(e.Location)
         ElseIf m_Tracking Is Nothing AndAlso Tool IsNot Nothing Then
-            Tool.OnMouseDown(Button(e), Shift(), e.X, e.Y)
+            Tool.OnMouseDown(Button(e), 0, e.X, e.Y)
         End If
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         m_Hover = e.Location
-        If m_Tracking IsNot Nothing Then
-            Invalidate()
-        ElseIf Tool IsNot Nothing Then
-            Tool.OnMouseMove(Button(e), Shift(), e.X, e.Y)
-        End If
+        If m_Tracking IsNot Nothing Then Invalidate()
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
         If m_Tracking = "Rectangle" Then
             m_Track.Add(e.Location)
             m_Tracking = Nothing
-        ElseIf m_Tracking Is Nothing AndAlso Tool IsNot Nothing Then
-            Tool.OnMouseUp(Button(e), Shift(), e.X, e.Y)
         End If
     End Sub
 
     Protected Overrides Sub OnMouseDoubleClick(ByVal e As MouseEventArgs)
-        If m_Tracking = "Polygon" AndAlso m_Track.Count >= 3 Then
-            m_Tracking = Nothing
-        ElseIf m_Tracking Is Nothing AndAlso Tool IsNot Nothing Then
-            Tool.OnDblClick()
-        End If
+        If m_Tracking = "Polygon" AndAlso m_Track.Count >= 3 Then m_Tracking = Nothing
     End Sub
 
 End Class

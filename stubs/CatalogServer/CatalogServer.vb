@@ -1,10 +1,10 @@
 ' Stand-in for the web servers that the plug-in talks to (the DALI, ADM and CCO catalogues, the
 ' quicklook images, the app-info server of the update check with its language files, and the
-' online-help, contact and order pages), on loopback only.
+' online-help, contact and download pages), on loopback only.
 '
-' Start: mono CatalogServer.exe <port> [version number] [upgrade level] [languages folder]
-' The version number and upgrade level (M = mandatory) go into the app-info XML; the languages
-' folder defaults to the plug-in's 001_ArcMapPlugin/src/Ressources/languages above this program.
+' Start: mono CatalogServer.exe <port> [version number] [upgrade level]
+' The version number and upgrade level (M = mandatory) go into the app-info XML; the language
+' files are those of the plug-in's 001_ArcMapPlugin/src/Ressources/languages above this program.
 
 Module CatalogServer
 
@@ -14,17 +14,15 @@ Module CatalogServer
 
     Sub Main(ByVal p_Args As String())
         Dim l_Port As Integer = CInt(p_Args(0))
-        Console.SetOut(New StreamWriter(Console.OpenStandardOutput()) With {.AutoFlush = True})
         If p_Args.Length > 1 Then m_Version = p_Args(1)
         If p_Args.Length > 2 Then m_UpgradeLevel = p_Args(2)
-        m_LanguagesFolder = If(p_Args.Length > 3, p_Args(3), FindLanguagesFolder())
+        m_LanguagesFolder = FindLanguagesFolder()
         Catalogue.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "catalogue.csv"))
 
         Dim l_Listener As New HttpListener
         l_Listener.Prefixes.Add("http://127.0.0.1:" & l_Port & "/")
         l_Listener.Prefixes.Add("http://localhost:" & l_Port & "/")
         l_Listener.Start()
-        Console.WriteLine("Catalogue stand-in on http://127.0.0.1:" & l_Port & "/ (" & Scenes.Count & " scenes, languages from " & m_LanguagesFolder & ")")
         While True
             Dim l_Context As HttpListenerContext = l_Listener.GetContext()
             Threading.ThreadPool.QueueUserWorkItem(Sub() Handle(l_Context))
@@ -53,8 +51,6 @@ Module CatalogServer
                 l_Answer = DaliSearch(l_Query, l_Base)
             ElseIf l_Path.StartsWith("/dali/Features/") Then
                 l_Answer = DaliById(l_Path.Substring(15), l_Query, l_Base)
-            ElseIf l_Path.StartsWith("/dali/metadata/") AndAlso Find(l_Path.Substring(15)) IsNot Nothing Then
-                l_Answer = DaliFeature(Find(l_Path.Substring(15)), l_Base).ToString()
             ElseIf l_Path = "/adm/search" AndAlso l_Request.HttpMethod = "POST" Then
                 l_Answer = AdmSearch(Body(l_Request), l_Base)
             ElseIf l_Path = "/cco" AndAlso l_Request.HttpMethod = "POST" Then
@@ -75,8 +71,7 @@ Module CatalogServer
             ElseIf l_Path.StartsWith("/languages/") AndAlso File.Exists(Path.Combine(m_LanguagesFolder, Path.GetFileName(l_Path))) Then
                 l_Type = "text/plain; charset=utf-8"
                 l_Answer = File.ReadAllBytes(Path.Combine(m_LanguagesFolder, Path.GetFileName(l_Path)))
-            ElseIf l_Path = "/help.html" OrElse l_Path = "/contact.html" OrElse l_Path = "/download.html" OrElse
-                (l_Path.StartsWith("/shop/satellite-image/") AndAlso Find(Path.GetFileName(l_Path)) IsNot Nothing) Then
+            ElseIf l_Path = "/help.html" OrElse l_Path = "/contact.html" OrElse l_Path = "/download.html" Then
                 l_Type = "text/html; charset=utf-8"
                 l_Answer = Page(l_Path)
             Else
@@ -90,7 +85,6 @@ Module CatalogServer
             l_Answer = ex.Message
         End Try
         Dim l_Bytes As Byte() = If(TypeOf l_Answer Is Byte(), l_Answer, Text.Encoding.UTF8.GetBytes(CStr(l_Answer)))
-        Console.WriteLine(l_Request.HttpMethod & " " & l_Request.Url.PathAndQuery & " -> " & l_Status)
         With p_Context.Response
             .StatusCode = l_Status
             .ContentType = l_Type
@@ -102,10 +96,15 @@ Module CatalogServer
 
     ''' <summary>The query's pairs, unescaped (the plug-in does not encode them; blanks come as %20).</summary>
     Private Function Query(ByVal p_Request As HttpListenerRequest) As Dictionary(Of String, String)
+        Return Pairs(p_Request.Url.Query.TrimStart("?"c), AddressOf Uri.UnescapeDataString)
+    End Function
+
+    ''' <summary>The name=value pairs of a query or form text, each side passed through p_Decode.</summary>
+    Public Function Pairs(ByVal p_Text As String, ByVal p_Decode As Func(Of String, String)) As Dictionary(Of String, String)
         Dim l_Pairs As New Dictionary(Of String, String)
-        For Each l_Pair As String In p_Request.Url.Query.TrimStart("?"c).Split("&"c)
+        For Each l_Pair As String In p_Text.Split("&"c)
             Dim l_At As Integer = l_Pair.IndexOf("="c)
-            If l_At > 0 Then l_Pairs(Uri.UnescapeDataString(l_Pair.Substring(0, l_At))) = Uri.UnescapeDataString(l_Pair.Substring(l_At + 1))
+            If l_At > 0 Then l_Pairs(p_Decode(l_Pair.Substring(0, l_At))) = p_Decode(l_Pair.Substring(l_At + 1))
         Next
         Return l_Pairs
     End Function
@@ -143,12 +142,9 @@ Module CatalogServer
             Case "/download.html"
                 l_Title = "Download"
                 l_Text = "Version " & m_Version & " of the plug-in. Its installer is not served by this local catalogue."
-            Case "/contact.html"
+            Case Else
                 l_Title = "Contact us"
                 l_Text = "For more information on this product, write to the catalogue team."
-            Case Else
-                l_Title = "Quote request"
-                l_Text = "A quote is requested for the scene " & Path.GetFileName(p_Path) & "."
         End Select
         Return "<html><head><title>" & l_Title & "</title></head><body><h1>" & l_Title & "</h1><p>" & l_Text & "</p></body></html>"
     End Function

@@ -14,6 +14,11 @@ Public Class Scene
     Public Function Footprint() As Double()()
         Return {New Double() {West, North}, New Double() {East, North}, New Double() {East, South}, New Double() {West, South}}
     End Function
+
+    ''' <summary>True when the footprint overlaps the zone (a list of (lon, lat) rings).</summary>
+    Public Function Meets(ByVal p_Zone As List(Of Double()())) As Boolean
+        Return Intersects(New List(Of Double()()) From {Footprint()}, p_Zone)
+    End Function
 End Class
 
 Public Module Catalogue

@@ -20,10 +20,6 @@ Public Module Services
             Select Case Arg(p_Query, "zt")
                 Case "Polygon"
                     l_Zone = New List(Of Double()()) From {If(Arg(p_Query, "pts"), "").Split(","c).Select(Function(p) p.Trim.Split(" "c).Select(Function(v) CDbl(ToNumber(v, "pts"))).ToArray()).ToArray()}
-                Case "Rectangle"
-                    Dim l_N = ToNumber(Arg(p_Query, "nwlat"), "nwlat"), l_W = ToNumber(Arg(p_Query, "nwlon"), "nwlon")
-                    Dim l_S = ToNumber(Arg(p_Query, "selat"), "selat"), l_E = ToNumber(Arg(p_Query, "selon"), "selon")
-                    l_Zone = New List(Of Double()()) From {New Double()() {New Double() {l_W, l_N}, New Double() {l_E, l_N}, New Double() {l_E, l_S}, New Double() {l_W, l_S}}}
             End Select
             Return DaliAnswer(Scenes.Where(Function(s) _
                 (l_Sd Is Nothing OrElse s.AcquisitionDate >= l_Sd.Value) AndAlso (l_Ed Is Nothing OrElse s.AcquisitionDate <= l_Ed.Value) AndAlso
@@ -31,7 +27,7 @@ Public Module Services
                 (l_MinR Is Nothing OrElse s.Resolution >= l_MinR.Value) AndAlso (l_MaxR Is Nothing OrElse s.Resolution <= l_MaxR.Value) AndAlso
                 (String.IsNullOrEmpty(l_Sf) OrElse String.Equals(s.SensorFamily, l_Sf, StringComparison.OrdinalIgnoreCase)) AndAlso
                 (String.IsNullOrEmpty(l_Sc) OrElse String.Equals(s.Station, l_Sc, StringComparison.OrdinalIgnoreCase)) AndAlso
-                (l_Zone Is Nothing OrElse Intersects(New List(Of Double()()) From {s.Footprint()}, l_Zone))), p_Base)
+                (l_Zone Is Nothing OrElse s.Meets(l_Zone))), p_Base)
         Catch ex As FormatException
             Return BadRequest(ex.Message)
         End Try
@@ -54,7 +50,7 @@ Public Module Services
     End Function
 
     ''' <summary>A flat feature object with every member that ParseDaliJsonObject reads.</summary>
-    Public Function DaliFeature(ByVal p_Scene As Scene, ByVal p_Base As String) As JObject
+    Private Function DaliFeature(ByVal p_Scene As Scene, ByVal p_Base As String) As JObject
         With p_Scene
             Return New JObject(New JProperty("productId", .ProductId), New JProperty("metadataUrl", p_Base & "/dali/metadata/" & .ProductId),
                 New JProperty("imageUrl", QuicklookUrl(p_Scene, p_Base)), New JProperty("acquisitionDate", .AcquisitionDate.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)),
@@ -116,20 +112,16 @@ Public Module Services
     ''' criteria_ids={..} (not used), count (page size) and pw (page, from 1).
     ''' </summary>
     Public Function AdmSearch(ByVal p_Body As String, ByVal p_Base As String) As String
-        Dim l_Form As New Dictionary(Of String, String)
-        For Each l_Pair As String In p_Body.Split("&"c)
-            Dim l_At As Integer = l_Pair.IndexOf("="c)
-            If l_At > 0 Then l_Form(l_Pair.Substring(0, l_At)) = l_Pair.Substring(l_At + 1)
-        Next
+        Dim l_Form As Dictionary(Of String, String) = Pairs(p_Body, Function(t) t)
         Dim l_Zone As New List(Of Double()())
         CollectRings(JObject.Parse(l_Form("geometry"))("coordinates"), l_Zone)
         Dim l_Dates() As String = Range(l_Form, "acquisitionDate")
         Dim l_From = ToDate(l_Dates(0), "acquisitionDate"), l_To = ToDate(l_Dates.Last, "acquisitionDate")
         If l_To IsNot Nothing AndAlso l_Dates.Last.Trim.Length <= 10 Then l_To = l_To.Value.AddDays(1).AddTicks(-1)
         Dim l_Angles() As String = Range(l_Form, "incidenceAngle"), l_Clouds() As String = Range(l_Form, "cloudCover")
-        Dim l_Count As Integer = If(l_Form.ContainsKey("count"), CInt(l_Form("count")), 250), l_Page As Integer = If(l_Form.ContainsKey("pw"), CInt(l_Form("pw")), 1)
+        Dim l_Count As Integer = CInt(l_Form("count")), l_Page As Integer = CInt(l_Form("pw"))
 
-        Dim l_Found = Scenes.Where(Function(s) Intersects(New List(Of Double()()) From {s.Footprint()}, l_Zone) AndAlso
+        Dim l_Found = Scenes.Where(Function(s) s.Meets(l_Zone) AndAlso
             (l_From Is Nothing OrElse s.AcquisitionDate >= l_From.Value) AndAlso (l_To Is Nothing OrElse s.AcquisitionDate <= l_To.Value) AndAlso
             Within(Math.Abs(s.Incidence), l_Angles) AndAlso Within(s.Cloud, l_Clouds)).OrderByDescending(Function(s) s.AcquisitionDate).ToList()
 
@@ -203,7 +195,7 @@ Public Module Services
         If l_PosList IsNot Nothing Then
             Dim l_V() As Double = l_PosList.InnerText.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(v) CDbl(ToNumber(v, "posList"))).ToArray()
             Dim l_Zone As New List(Of Double()()) From {Enumerable.Range(0, l_V.Length \ 2).Select(Function(i) New Double() {l_V(2 * i + 1), l_V(2 * i)}).ToArray()}
-            l_Tests.Add(Function(s) Intersects(New List(Of Double()()) From {s.Footprint()}, l_Zone))
+            l_Tests.Add(Function(s) s.Meets(l_Zone))
         End If
         If l_Doc.GetElementsByTagName("cat:MissionSatellite").Cast(Of XmlNode).Any(Function(n) n.InnerText = "PHR") Then l_Tests.Add(Function(s) s.Satellite.StartsWith("PHR"))
         Dim l_Ids As New List(Of String)

@@ -63,24 +63,8 @@ Namespace ESRI.ArcGIS.ArcMapUI
         Public Event OnContextMenu As IDocumentEvents_OnContextMenuEventHandler Implements IDocumentEvents_Event.OnContextMenu
         Public Event OpenDocument As IDocumentEvents_OpenDocumentEventHandler Implements IDocumentEvents_Event.OpenDocument
 
-        Public Sub RaiseActiveViewChanged()
-            RaiseEvent ActiveViewChanged()
-        End Sub
-
         Public Sub RaiseBeforeCloseDocument()
             RaiseEvent BeforeCloseDocument()
-        End Sub
-
-        Public Sub RaiseCloseDocument()
-            RaiseEvent CloseDocument()
-        End Sub
-
-        Public Sub RaiseMapsChanged()
-            RaiseEvent MapsChanged()
-        End Sub
-
-        Public Sub RaiseNewDocument()
-            RaiseEvent NewDocument()
         End Sub
     End Class
 

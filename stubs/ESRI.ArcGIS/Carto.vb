@@ -98,11 +98,9 @@ Namespace ESRI.ArcGIS.Carto
         Implements IRasterLayer
         Public Property Name As String Implements ILayer.Name
         Public Property Renderer As IRasterRenderer = New RasterStretchColorRampRenderer Implements IRasterLayer.Renderer
-        Public Property Dataset As IRasterDataset
         Public Property Raster As IRaster
 
         Public Sub CreateFromDataset(rasterDataset As IRasterDataset) Implements IRasterLayer.CreateFromDataset
-            Dataset = rasterDataset
         End Sub
 
         Public Sub CreateFromRaster(raster As IRaster) Implements IRasterLayer.CreateFromRaster

@@ -27,18 +27,12 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
     End Class
 
     Public Class RasterWorkspace
-        Implements IWorkspace, IRasterWorkspace2
-        Public ReadOnly Property PathName As String Implements IWorkspace.PathName
-        Public ReadOnly Property ConnectionProperties As IPropertySet = New PropertySet Implements IWorkspace.ConnectionProperties
+        Inherits Workspace
+        Implements IRasterWorkspace2
 
         Public Sub New(p_Path As String)
-            PathName = p_Path
-            ConnectionProperties.SetProperty("DATABASE", p_Path)
+            MyBase.New(p_Path)
         End Sub
-
-        Public Function Datasets(datasetType As esriDatasetType) As IEnumDataset Implements IWorkspace.Datasets
-            Return New EnumDataset(New IDataset() {})
-        End Function
 
         Public Function OpenRasterDataset(name As String) As IRasterDataset Implements IRasterWorkspace2.OpenRasterDataset
             Return If(IO.File.Exists(IO.Path.Combine(PathName, name)), New RasterDataset(name, Me), Nothing)
@@ -69,7 +63,6 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
 
     Public Class Raster
         Implements IRasterBandCollection, IRaster, IRaster2, IRasterProps, IRasterDefaultProps, ISaveAs2
-        Public ReadOnly Property Bands As New List(Of IRasterDataset)
         Public Property ResampleMethod As rstResamplingTypes Implements IRaster.ResampleMethod
         Public Property GeodataXform As IGeodataXform Implements IRaster2.GeodataXform
         Public Property NoDataValue As Object Implements IRasterProps.NoDataValue
@@ -78,7 +71,6 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
         Public Property Extent As IEnvelope Implements IRasterProps.Extent
 
         Public Sub AppendBands(bands As IRasterDataset) Implements IRasterBandCollection.AppendBands
-            Me.Bands.Add(bands)
             Width = DirectCast(bands, RasterDataset).Size.Width
             Height = DirectCast(bands, RasterDataset).Size.Height
         End Sub
@@ -110,13 +102,11 @@ Namespace ESRI.ArcGIS.DataSourcesRaster
         Implements IPolynomialXform
         Public Property FromPoints As IPointCollection
         Public Property ToPoints As IPointCollection
-        Public Property Order As Integer
         Public Property SpatialReference As ISpatialReference Implements IGeodataXform.SpatialReference
 
         Public Sub DefineFromControlPoints(fromPoints As IPointCollection, toPoints As IPointCollection, order As Integer) Implements IPolynomialXform.DefineFromControlPoints
             Me.FromPoints = fromPoints
             Me.ToPoints = toPoints
-            Me.Order = order
         End Sub
 
         Public Sub TransformCellsize(direction As esriTransformDirection, ByRef dx As Double, ByRef dy As Double, areaOfInterest As IEnvelope) Implements IGeodataXform.TransformCellsize

@@ -61,7 +61,7 @@ Namespace ESRI.ArcGIS.Framework
 
         Public Function CreateMacroItem(name As String, Optional faceID As Object = Nothing, Optional action As Object = Nothing, Optional before As Object = Nothing) As ICommandItem Implements ICommandBar.CreateMacroItem
             Dim l_Item As New CommandItem With {.Name = name, .Caption = name, .Parent = Me}
-            Items.Insert(If(before Is Nothing, Items.Count, Math.Min(CInt(before), Items.Count)), l_Item)
+            Items.Insert(Math.Min(CInt(before), Items.Count), l_Item)
             Return l_Item
         End Function
     End Class

@@ -82,17 +82,15 @@ Namespace ESRI.ArcGIS.Geodatabase
 
     Public Class GeometryDef
         Implements IGeometryDefEdit
-        Private ReadOnly m_GridSizes As New Dictionary(Of Integer, Double)
         Public Property GeometryType As esriGeometryType Implements IGeometryDefEdit.GeometryType
         Public Property SpatialReference As ISpatialReference Implements IGeometryDefEdit.SpatialReference
         Public Property GridCount As Integer Implements IGeometryDefEdit.GridCount
 
         Public Property GridSize(index As Integer) As Double Implements IGeometryDefEdit.GridSize
             Get
-                Return If(m_GridSizes.ContainsKey(index), m_GridSizes(index), 0)
+                Return 0
             End Get
             Set(value As Double)
-                m_GridSizes(index) = value
             End Set
         End Property
     End Class

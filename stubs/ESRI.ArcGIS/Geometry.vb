@@ -193,13 +193,7 @@ Namespace ESRI.ArcGIS.Geometry
             End Get
         End Property
 
-        Public ReadOnly Property ExteriorRingCount As Integer Implements IPolygon.ExteriorRingCount
-            Get
-                Return m_Parts.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property GeometryCount As Integer Implements IGeometryCollection.GeometryCount
+        Public ReadOnly Property GeometryCount As Integer Implements IGeometryCollection.GeometryCount, IPolygon.ExteriorRingCount
             Get
                 Return m_Parts.Count
             End Get
@@ -319,10 +313,8 @@ Namespace ESRI.ArcGIS.Geometry
         End Sub
 
         Public Sub Expand(dx As Double, dy As Double, asRatio As Boolean) Implements IEnvelope.Expand
-            If asRatio Then
-                dx = Width * (dx - 1) / 2
-                dy = Height * (dy - 1) / 2
-            End If
+            dx = Width * (dx - 1) / 2
+            dy = Height * (dy - 1) / 2
             PutCoords(XMin - dx, YMin - dy, XMax + dx, YMax + dy)
         End Sub
 
@@ -366,19 +358,13 @@ Namespace ESRI.ArcGIS.Geometry
         Public Sub SetDomain(xMin As Double, xMax As Double, yMin As Double, yMax As Double) Implements ISpatialReference.SetDomain
         End Sub
 
-        Public Sub ImportSpatialReferenceFromPRJ(prjSpatialReference As String, ByRef bytesRead As Integer) Implements IPRJSpatialReferenceGEN.ImportSpatialReferenceFromPRJ
-            bytesRead = prjSpatialReference.Length
-        End Sub
-
-        Public Sub ImportFromESRISpatialReference(spatRefStr As String, ByRef bytesRead As Integer) Implements IESRISpatialReference.ImportFromESRISpatialReference
-            bytesRead = spatRefStr.Length
+        Public Sub ImportFromESRISpatialReference(spatRefStr As String, ByRef bytesRead As Integer) Implements IESRISpatialReference.ImportFromESRISpatialReference, IPRJSpatialReferenceGEN.ImportSpatialReferenceFromPRJ
         End Sub
     End Class
 
     Public Class ProjectedCoordinateSystem
         Implements IProjectedCoordinateSystem
         Private m_CentralMeridianDegrees As Double
-        Public Property FactoryCode As Integer
         Public Property FalseEasting As Double Implements IProjectedCoordinateSystem.FalseEasting
         Public Property FalseNorthing As Double Implements IProjectedCoordinateSystem.FalseNorthing
         Public Property StandardParallel1 As Double Implements IProjectedCoordinateSystem.StandardParallel1
@@ -422,7 +408,7 @@ Namespace ESRI.ArcGIS.Geometry
         End Function
 
         Public Function CreateProjectedCoordinateSystem(pcsType As Integer) As IProjectedCoordinateSystem Implements ISpatialReferenceFactory.CreateProjectedCoordinateSystem
-            Return New ProjectedCoordinateSystem With {.FactoryCode = pcsType}
+            Return New ProjectedCoordinateSystem
         End Function
     End Class
 

@@ -135,12 +135,7 @@ Namespace Jayrock.Json
             If Not m_Reader.Read() Then Return False
             Dim l_Name As String
             Select Case m_Reader.TokenType
-                Case Newtonsoft.Json.JsonToken.StartObject : l_Name = "Object"
-                Case Newtonsoft.Json.JsonToken.EndObject : l_Name = "EndObject"
-                Case Newtonsoft.Json.JsonToken.StartArray : l_Name = "Array"
-                Case Newtonsoft.Json.JsonToken.EndArray : l_Name = "EndArray"
                 Case Newtonsoft.Json.JsonToken.PropertyName : l_Name = "Member"
-                Case Newtonsoft.Json.JsonToken.Integer, Newtonsoft.Json.JsonToken.Float : l_Name = "Number"
                 Case Else : l_Name = m_Reader.TokenType.ToString()
             End Select
             m_TokenClass = New JsonTokenClass(l_Name)
