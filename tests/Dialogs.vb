@@ -21,6 +21,15 @@ Public Class Dialogs
         m_Timer.Start()
     End Sub
 
+    ''' <summary>Runs p_Job with the answers to the dialogs it opens; none is left unanswered.</summary>
+    Public Shared Function Answer(ByVal p_Job As Action, ByVal ParamArray p_Answers As Action(Of Form)()) As Dialogs
+        Using l_Dialogs As New Dialogs(p_Answers)
+            p_Job()
+            Assert.Empty(l_Dialogs.Unexpected)
+            Return l_Dialogs
+        End Using
+    End Function
+
     ''' <summary>Clicks the button whose text is p_Text (OK, Yes, No... of a message box).</summary>
     Public Shared Function Press(ByVal p_Text As String) As Action(Of Form)
         Return Sub(f)

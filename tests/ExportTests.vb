@@ -66,11 +66,7 @@ Public Class ExportTests
     ''' <summary>Creates the command, clicks it and answers its dialogs; returns the message boxes' texts.</summary>
     Private Function Run(ByVal p_Command As ICommand, ByVal ParamArray p_Answers As Action(Of Form)()) As List(Of String)
         p_Command.OnCreate(m_Application)
-        Using l_Dialogs As New Dialogs(p_Answers)
-            p_Command.OnClick()
-            Assert.Empty(l_Dialogs.Unexpected)
-            Return l_Dialogs.Messages
-        End Using
+        Return Dialogs.Answer(AddressOf p_Command.OnClick, p_Answers).Messages
     End Function
 
     Private Shared Function NewFolder() As String

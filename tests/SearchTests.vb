@@ -154,10 +154,7 @@ Public Class SearchTests
     <Fact>
     Public Sub SearchByIdsAddsTheScenesFound()
         Dim l_App = Host()
-        Using l_Dialogs As New Dialogs(Ids(k_Id1, k_Id5, k_Id9, "DS_SPOT6_999999999999999_TLS_TLS_PAN_PAN_E001N43_00001"))
-            Search(l_App).OnClick()
-            Assert.Empty(l_Dialogs.Unexpected)
-        End Using
+        Dialogs.Answer(AddressOf Search(l_App).OnClick, Ids(k_Id1, k_Id5, k_Id9, "DS_SPOT6_999999999999999_TLS_TLS_PAN_PAN_E001N43_00001"))
         Dim l_Layer = NewestGroup(l_App).Values.Single()
         Assert.StartsWith("DALI ", l_Layer.Name)
         Assert.Equal(Sorted(k_Id1, k_Id5, k_Id9), Sorted(Column(l_Layer.FeatureClass, "Id").ToArray()))
@@ -186,10 +183,7 @@ Public Class SearchTests
         Dim l_App = Host()
         SetAoi()
         Dim l_Texts As New List(Of String)
-        Using l_Dialogs As New Dialogs(Fill(3, p_From:=-150), Read(l_Texts))
-            Search(l_App).OnClick()
-            Assert.Empty(l_Dialogs.Unexpected)
-        End Using
+        Dialogs.Answer(AddressOf Search(l_App).OnClick, Fill(3, p_From:=-150), Read(l_Texts))
         Assert.Matches("DeliveryTicket : CCO-\S+\r\nProcessingStatus : IN_PROGRESS \(1 datastrips\)\r\nAvailabilityForecast : \S+", l_Texts.Single())
         Dim l_Folder = Directory.GetFiles(TestEnvironment.StorageDirectory, "response.txt", SearchOption.AllDirectories).Select(Function(p) Path.GetDirectoryName(p)).Max()
         Assert.Contains("<cat:MissionSatellite>PHR</cat:MissionSatellite>", File.ReadAllText(Path.Combine(l_Folder, "request.xml")))

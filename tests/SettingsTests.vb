@@ -25,15 +25,6 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    ''' <summary>Clicks the command with the answers to the dialogs it opens; none is left unanswered.</summary>
-    Private Shared Function Click(ByVal p_Command As ESRI.ArcGIS.SystemUI.ICommand, ByVal ParamArray p_Answers As Action(Of Form)()) As Dialogs
-        Using l_Dialogs As New Dialogs(p_Answers)
-            p_Command.OnClick()
-            Assert.Empty(l_Dialogs.Unexpected)
-            Return l_Dialogs
-        End Using
-    End Function
-
     ''' <summary>
     ''' A forwarding HTTP proxy on loopback for one request: it keeps the request line and fetches
     ''' the path from the catalogue stand-in of this run.
@@ -63,7 +54,7 @@ Public Class SettingsTests
                 Dim l_Criterias As IBCriterias = BSearchManager.GetInstance().Criterias
                 Dim l_Command As New UAOCmdSearchPreferences()
                 l_Command.OnCreate(New MxApplication())
-                Click(l_Command,
+                Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "90"
                         Dialogs.Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
@@ -72,7 +63,7 @@ Public Class SettingsTests
                         Dialogs.Press("Save")(f)
                     End Sub)
                 Assert.Equal({0.5, 12.5, 90}, {l_Criterias.MaxCloudCoverage, l_Criterias.MaxIncidence, (Date.Today - l_Criterias.StartDate.Date).TotalDays})
-                Click(l_Command,
+                Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "7"
                         Dialogs.Press("Cancel")(f)
@@ -82,7 +73,7 @@ Public Class SettingsTests
                     Assert.Equal({90, 0.5, 12.5}, {.AoiContraints.DefaultAcquisitionPeriodDays, .AoiContraints.MaxCloudCoverage, .IncidenceAngle.ToDegree})
                 End With
 
-                Click(l_Command,
+                Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dialogs.Press("Default")(f)
                         Dialogs.Press("Save")(f)
@@ -104,7 +95,7 @@ Public Class SettingsTests
                 BSettings.GetInstance().DaliBaseUrl = "http://catalogue.test:" & TestEnvironment.Port & "/dali/"
                 Dim l_Command As New UAOCmdConnectionSettings()
                 l_Command.OnCreate(New MxApplication())
-                Dim l_Dialogs As Dialogs = Click(l_Command,
+                Dim l_Dialogs As Dialogs = Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dialogs.Find(Of CheckBox)(f, "UseProxyCkBox").Checked = True
                         Dialogs.Find(Of TextBox)(f, "ServerTxtBox").Text = "127.0.0.1"
@@ -155,7 +146,7 @@ Public Class SettingsTests
                 Dim l_Offered As String() = Nothing
                 l_Open.Show()
                 Try
-                    Click(l_Command,
+                    Dialogs.Answer(AddressOf l_Command.OnClick,
                         Sub(f)
                             Dim l_Languages As ComboBox = Dialogs.Find(Of ComboBox)(f, "languageCB")
                             l_Offered = l_Languages.Items.Cast(Of String).OrderBy(Function(l) l).ToArray()
@@ -184,7 +175,7 @@ Public Class SettingsTests
                 Dim l_Error As String = Nothing, l_PortShown As String = Nothing
                 Dim l_Command As New UAOCmdConnectionSettings()
                 l_Command.OnCreate(New MxApplication())
-                Click(l_Command,
+                Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dim l_Port As TextBox = Dialogs.Find(Of TextBox)(f, "PortTextBox")
                         For Each l_Text As String In {"3128", "70000", "80a"}

@@ -108,7 +108,7 @@ Namespace Jayrock.Json
         End Sub
     End Class
 
-    ''' <summary>Token stream over a JSON text: Object, EndObject, Array, EndArray, Member, String, Number, Boolean, Null.</summary>
+    ''' <summary>Token stream over a JSON text; a token's class is Member for a name, else its JSON.NET token type (EndObject, String...).</summary>
     Public Class JsonTextReader
         Private ReadOnly m_Reader As Newtonsoft.Json.JsonTextReader
 
@@ -133,11 +133,7 @@ Namespace Jayrock.Json
 
         Public Function Read() As Boolean
             If Not m_Reader.Read() Then Return False
-            Dim l_Name As String
-            Select Case m_Reader.TokenType
-                Case Newtonsoft.Json.JsonToken.PropertyName : l_Name = "Member"
-                Case Else : l_Name = m_Reader.TokenType.ToString()
-            End Select
+            Dim l_Name As String = If(m_Reader.TokenType = Newtonsoft.Json.JsonToken.PropertyName, "Member", m_Reader.TokenType.ToString())
             m_TokenClass = New JsonTokenClass(l_Name)
             m_Token = New JsonToken(Conversion.JsonConvert.Text(m_Reader.Value))
             Return True
