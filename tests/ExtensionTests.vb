@@ -36,6 +36,28 @@ Public Class ExtensionTests
         Assert.Contains("ArcMapPlugin.UAOCmdAbout", l_Names)
     End Sub
 
+    ''' <summary>The sample command is on no bar: ArcMap lists it in its category, and clicking it shows its message.</summary>
+    <Fact>
+    Public Sub TheSampleCommandOfTheCategoryShowsItsMessage()
+        TestEnvironment.Prepare()
+        Dim l_Command As ICommand = GetType(UAOExtension).Assembly.CreateInstance("ArcMapPlugin.UAOCmdSample")
+        l_Command.OnCreate(New MxApplication())
+        Assert.Equal("ArcMapPlugin", l_Command.Category)
+        Assert.Equal("Action", Dialogs.Answer(AddressOf l_Command.OnClick, Dialogs.Press("OK")).Messages.Single())
+    End Sub
+
+    <Fact>
+    Public Sub StartingAppliesTheSavedLanguage()
+        TestEnvironment.Prepare()
+        File.WriteAllText(TestEnvironment.SettingsFile, Text.RegularExpressions.Regex.Replace(File.ReadAllText(TestEnvironment.SettingsFile), "<Language>\w*</Language>", "<Language>FR</Language>"))
+        Try
+            Call New UAOExtension().Startup(New MxApplication())
+            Assert.Equal("Recherche d'images", CType(GetType(UAOExtension).Assembly.CreateInstance("ArcMapPlugin.UAOToolBar"), BaseCommandBar).Caption)
+        Finally
+            BLanguageManager.GetInstance().SetLanguage("EN")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub EnablingChecksForUpdatesAndTheConnection()
         TestEnvironment.Prepare()
@@ -75,12 +97,13 @@ Public Class ExtensionTests
 
     ''' <summary>
     ''' Closing a document with an AOI layer removes it and asks whether to keep the results: No
-    ''' removes the result layers and, at exit, the result folders and images; Yes keeps them.
+    ''' removes the result layers and, at exit, the result folders and images; Yes keeps them, and
+    ''' the last answer decides.
     ''' </summary>
     <Theory>
     <InlineData("No")>
-    <InlineData("Yes")>
-    Public Sub ClosingTheDocumentAsksToKeepTheResultsAndExitCleansThem(ByVal p_Answer As String)
+    <InlineData("No Yes")>
+    Public Sub ClosingTheDocumentAsksToKeepTheResultsAndExitCleansThem(ByVal p_Answers As String)
         TestEnvironment.Prepare()
         Dim l_Application As New MxApplication()
         Dim l_Document As MxDocument = l_Application.Document
@@ -88,25 +111,28 @@ Public Class ExtensionTests
         l_Extension.Startup(l_Application)
         l_Application.RaiseInitialized()
         Dim l_Storage As String = BSettings.GetInstance().StorageDirectory
-        BSettings.GetInstance().StorageDirectory = Path.Combine(TestEnvironment.StorageDirectory, "close " & p_Answer)
+        BSettings.GetInstance().StorageDirectory = Path.Combine(TestEnvironment.StorageDirectory, "close " & p_Answers)
         Dim l_Results As String = Path.Combine(BSettings.GetInstance().StorageDirectory, "20240102 030405")
         Directory.CreateDirectory(l_Results)
         Directory.CreateDirectory(Path.Combine(BSettings.GetInstance().StorageDirectory, "images"))
         Try
-            Using l_Dialogs As New Dialogs(Dialogs.Press(p_Answer))
-                CType(l_Extension, IExtensionConfig).State = esriExtensionState.esriESEnabled
-                Dim l_Group As New GroupLayer With {.Name = "Search 20240102 030405"}
-                l_Group.Add(New FeatureLayer With {.Name = "AOI"})
-                l_Document.FocusMap.AddLayer(l_Group)
-                l_Document.RaiseBeforeCloseDocument()
-                Assert.Empty(l_Dialogs.Unexpected)
-                Assert.Single(l_Dialogs.Messages)
-            End Using
-            Assert.Equal(If(p_Answer = "No", 0, 1), l_Document.FocusMap.LayerCount)
+            CType(l_Extension, IExtensionConfig).State = esriExtensionState.esriESEnabled
+            For Each l_Answer In p_Answers.Split(" "c)
+                Using l_Dialogs As New Dialogs(Dialogs.Press(l_Answer))
+                    Dim l_Group As New GroupLayer With {.Name = "Search 20240102 030405"}
+                    l_Group.Add(New FeatureLayer With {.Name = "AOI"})
+                    l_Document.FocusMap.AddLayer(l_Group)
+                    l_Document.RaiseBeforeCloseDocument()
+                    Assert.Empty(l_Dialogs.Unexpected)
+                    Assert.Single(l_Dialogs.Messages)
+                End Using
+            Next
+            Dim l_Kept As Boolean = p_Answers.EndsWith("Yes")
+            Assert.Equal(If(l_Kept, 1, 0), l_Document.FocusMap.LayerCount)
             Assert.Null(UAOMapServices.GetLayerRecursive(l_Document, "AOI"))
             l_Extension.Shutdown()
-            Assert.Equal(p_Answer = "Yes", Directory.Exists(l_Results))
-            Assert.Equal(p_Answer = "Yes", Directory.Exists(Path.Combine(BSettings.GetInstance().StorageDirectory, "images")))
+            Assert.Equal(l_Kept, Directory.Exists(l_Results))
+            Assert.Equal(l_Kept, Directory.Exists(Path.Combine(BSettings.GetInstance().StorageDirectory, "images")))
         Finally
             BSettings.GetInstance().StorageDirectory = l_Storage
         End Try

@@ -5,14 +5,17 @@ Imports ESRI.ArcGIS.Framework
 Partial Public Class UAOExtension
 
     ''' <summary>
-    ''' Called by ArcMap with the application: keeps it, loads the settings and the running
-    ''' application infos, and waits for the application to be initialized to wire the document
-    ''' events.
+    ''' Called by ArcMap with the application: keeps it, loads the settings, sets their saved
+    ''' language and loads the running application infos, and waits for the application to be
+    ''' initialized to wire the document events.
     ''' </summary>
     Public Sub Startup(ByRef p_InitializationData As Object) Implements esriSystem.IExtension.Startup
         m_Application = CType(p_InitializationData, IApplication)
 
         BSettings.GetInstance().Load()
+        ' Read before the language manager may first be created: its construction saves English.
+        Dim l_Language As String = BSettings.GetInstance().Language
+        BLanguageManager.GetInstance().SetLanguage(l_Language)
         BAppInfosManager.GetInstance().Load()
 
         m_mapStatusEvents = CType(m_Application, IApplicationStatusEvents_Event)

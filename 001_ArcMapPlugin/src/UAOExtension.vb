@@ -218,13 +218,16 @@ Partial Public Class UAOExtension
                         Dim l_Message As String = BLanguageManager.GetInstance.GetValue("conserveOrClean.seachResults.question").Replace("{0}", BSettings.GetInstance.StorageDirectory)
 
                         ' No removes the result layers now and defers the file deletion to
-                        ' shutdown. Yes keeps both the layers and the files.
+                        ' shutdown. Yes keeps both the layers and the files, whatever an earlier
+                        ' answer said.
                         If MsgBox(l_Message, MsgBoxStyle.YesNo, BLanguageManager.GetInstance.GetValue("conserveOrClean.seachResults.title")) = MsgBoxResult.No Then
                             DeleteLayer(CType(m_Application.Document, IMxDocument))
 
                             System.GC.Collect()
                             m_DeleteOnExit = True
 
+                        Else
+                            m_DeleteOnExit = False
                         End If
 
                     End If

@@ -1,7 +1,7 @@
 ' Stand-in for ArcMap (ArcGIS Desktop): the host window. It does ArcMap's part and no more: it creates
 ' the application, its document and focus map, the plug-in's extension, toolbar, menus and commands
-' by name (as ArcMap does by ProgID), sets the extension's state from the Extensions check box, polls
-' Enabled, calls OnClick, hands mouse presses on the map to the current tool, shows the status bar, and
+' by name (as ArcMap does by ProgID), lists the plug-in's registered commands of its category (Customize >
+' Commands), sets the extension's state from the Extensions check box, polls Enabled, calls OnClick, hands mouse presses on the map to the current tool, shows the status bar, and
 ' raises the document's BeforeCloseDocument, and calls Shutdown.
 Imports System.Reflection
 
@@ -47,8 +47,16 @@ Public Class HostWindow
                                     l_Box.Checked = l_Config.State = esriExtensionState.esriESEnabled
                                 End Sub
         Dim l_Customize As New ToolStripMenuItem("Customize")
-        l_Customize.DropDownItems.Add(New ToolStripMenuItem("Extensions", Nothing, l_Box))
+        Dim l_Commands As New ToolStripMenuItem("Commands")
+        l_Customize.DropDownItems.AddRange({New ToolStripMenuItem("Extensions", Nothing, l_Box), l_Commands})
         l_Menu.Items.AddRange({l_File, l_Customize})
+        ' The commands that register themselves in a category (ComRegisterFunction), those of category ArcMapPlugin.
+        For Each l_Type In m_Plugin.GetExportedTypes()
+            If l_Type.IsAbstract OrElse Not GetType(ICommand).IsAssignableFrom(l_Type) OrElse
+               Not l_Type.GetMethods().Any(Function(m) m.IsDefined(GetType(Runtime.InteropServices.ComRegisterFunctionAttribute), False)) Then Continue For
+            Dim l_Command As ICommand = Create(l_Type.FullName)
+            If l_Command.Category = "ArcMapPlugin" Then l_Commands.DropDownItems.Add(CommandItem(l_Command, New ToolStripMenuItem()))
+        Next
 
         m_Bar = m_Plugin.CreateInstance("ArcMapPlugin.UAOToolBar")
         AddItems(m_Bar, m_ToolBar.Items)
@@ -95,16 +103,22 @@ Public Class HostWindow
                 AddItems(l_Object, l_Drop.DropDownItems)
                 l_Item = l_Drop
             Else
-                l_Item = If(p_Items Is m_ToolBar.Items, New ToolStripButton(), New ToolStripMenuItem())
-                l_Item.Image = CommandImage(l_Object)
-                l_Item.DisplayStyle = If(l_Item.Image Is Nothing OrElse TypeOf l_Item Is ToolStripMenuItem, ToolStripItemDisplayStyle.ImageAndText, ToolStripItemDisplayStyle.Image)
-                AddHandler l_Item.Click, Sub() RunCommand(l_Object)
-                AddHandler l_Item.MouseEnter, Sub() CType(m_Application.StatusBar, StatusBar).Message = l_Object.Message
+                l_Item = CommandItem(l_Object, If(p_Items Is m_ToolBar.Items, New ToolStripButton(), New ToolStripMenuItem()))
             End If
             m_Items(l_Item) = l_Object
             p_Items.Add(l_Item)
         Next
     End Sub
+
+    ''' <summary>p_Item as the command's button or menu item: its image, click and status bar message.</summary>
+    Private Function CommandItem(ByVal p_Command As ICommand, ByVal p_Item As ToolStripItem) As ToolStripItem
+        p_Item.Image = CommandImage(p_Command)
+        p_Item.DisplayStyle = If(p_Item.Image Is Nothing OrElse TypeOf p_Item Is ToolStripMenuItem, ToolStripItemDisplayStyle.ImageAndText, ToolStripItemDisplayStyle.Image)
+        AddHandler p_Item.Click, Sub() RunCommand(p_Command)
+        AddHandler p_Item.MouseEnter, Sub() CType(m_Application.StatusBar, StatusBar).Message = p_Command.Message
+        m_Items(p_Item) = p_Command
+        Return p_Item
+    End Function
 
     ''' <summary>
     ''' The command's bitmap. ICommand.Bitmap is a GDI handle in an Integer (ArcMap is a 32-bit
