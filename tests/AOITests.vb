@@ -56,6 +56,17 @@ Public Class AOITests
         Dialogs.Find(Of Button)(p_Form, p_Button).PerformClick()
     End Sub
 
+    ''' <summary>Edits a cell of the polygon grid as the user does: its editor's fields (decimal degrees, or degrees, minutes, seconds) take the values.</summary>
+    Private Shared Sub TypeInCell(ByVal p_Grid As DataGridView, ByVal p_Row As Integer, ByVal p_Column As Integer, ByVal ParamArray p_Values As String())
+        p_Grid.CurrentCell = p_Grid.Rows(p_Row).Cells(p_Column)
+        Assert.True(p_Grid.BeginEdit(True))
+        Dim l_Fields = If(p_Values.Length = 1, {"DecimalDeegreeTxtBox"}, {"DeegreeTxtBox", "MinuteTextBox", "SecondTextBox"})
+        For i = 0 To p_Values.Length - 1
+            Dialogs.Controls(p_Grid.EditingControl).First(Function(c) c.Name = l_Fields(i) AndAlso c.Visible).Text = p_Values(i)
+        Next
+        Assert.True(p_Grid.EndEdit())
+    End Sub
+
     ''' <summary>Area in km² of a longitude/latitude box on the authalic sphere.</summary>
     Private Shared Function BoxKm2(ByVal p_West As Double, ByVal p_South As Double, ByVal p_East As Double, ByVal p_North As Double) As Double
         Return 6371.0072 ^ 2 * (p_East - p_West) * Math.PI / 180 * (Math.Sin(p_North * Math.PI / 180) - Math.Sin(p_South * Math.PI / 180))
@@ -99,8 +110,9 @@ Public Class AOITests
     End Sub
 
     ''' <summary>
-    ''' Each tab of the coordinates dialog; the polygon is typed in decimal degrees, then shown in
-    ''' degrees-minutes-seconds (40.515625° is 40° 30' 56.25") before it is created.
+    ''' Each tab of the coordinates dialog. The polygon's cells are typed in their editors: a point
+    ''' in decimal degrees, three in degrees-minutes-seconds (40° 40', -0° 30', two in the grid's
+    ''' new rows), a cell opened again, and the grid shown in decimal degrees again.
     ''' </summary>
     <Theory>
     <InlineData(0)>
@@ -115,13 +127,20 @@ Public Class AOITests
                                                Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 2)
                                            Next
                                            Dialogs.Find(Of Control)(f, "DblPointRadius").Text = "10"
-                                           Dim l_Grid = Dialogs.Find(Of DataGridView)(f, "PolygonDataGrid")
-                                           l_Grid.RowCount = 5
-                                           Dim l_Points = {40, 10, 40.515625, 10, 40.515625, 11, 40, 11}
-                                           For i = 0 To 7
-                                               l_Grid.Rows(i \ 2).Cells(i Mod 2).Value = l_Points(i)
-                                           Next
-                                           Dialogs.Find(Of RadioButton)(f, "dmsRadBtn").Checked = (p_Tab = 1)
+                                           If p_Tab = 1 Then
+                                               Dim l_Grid = Dialogs.Find(Of DataGridView)(f, "PolygonDataGrid")
+                                               TypeInCell(l_Grid, 0, 0, "40")
+                                               TypeInCell(l_Grid, 0, 1, "-0.5")
+                                               Dialogs.Find(Of RadioButton)(f, "dmsRadBtn").Checked = True
+                                               TypeInCell(l_Grid, 1, 0, "40", "40", "0")
+                                               TypeInCell(l_Grid, 1, 1, "-0", "30", "0")
+                                               TypeInCell(l_Grid, 2, 0, "40", "40", "0")
+                                               TypeInCell(l_Grid, 2, 1, "10", "0", "0")
+                                               TypeInCell(l_Grid, 3, 0, "40", "0", "0")
+                                               TypeInCell(l_Grid, 3, 1, "10", "0", "0")
+                                               TypeInCell(l_Grid, 1, 1)
+                                               Dialogs.Find(Of RadioButton)(f, "ddRadBtn").Checked = True
+                                           End If
                                            Press(f, "CreateAOIBtn")
                                        End Sub)
             Click(New UAOCmdXYAOI())
@@ -130,7 +149,7 @@ Public Class AOITests
         Dim l_Lat = 10 / 111.06, l_Lon = l_Lat / Math.Cos(Math.PI / 4)
         Select Case p_Tab
             Case 0 : AssertAOI(10, 40, 12, 42)
-            Case 1 : AssertAOI(10, 40, 11, 40 + 30 / 60 + 56 / 3600)
+            Case 1 : AssertAOI(-0.5, 40, 10, 40 + 40 / 60)
             Case 2 : AssertAOI(5 - l_Lon, 45 - l_Lat, 5 + l_Lon, 45 + l_Lat)
         End Select
     End Sub

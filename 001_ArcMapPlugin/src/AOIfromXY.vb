@@ -99,7 +99,9 @@ Public Class AOIfromXY
                     Dim cell As DataGridGeoCoordiantesCell = PolygonDataGrid.Rows(i).Cells(j)
                     cell.EditAsDecimalDeegree = EditModeAsDecimalDeegree_
                     'Modify values
-                    If EditModeAsDecimalDeegree_ Then
+                    If PolygonDataGrid.Rows(i).IsNewRow Then
+                        ' The grid's new row keeps its default value until a point is typed in it.
+                    ElseIf EditModeAsDecimalDeegree_ Then
                         ' Each cell's value is converted in place and stored as a string, so the
                         ' grid holds text after the first switch.
                         cell.Value = GeoUtils.Convert_Decimal(cell.Value).ToString()
@@ -159,6 +161,13 @@ Public Class AOIfromXY
         Next
     End Sub
 
+    ''' <summary>
+    ''' The row the user starts typing in the grid's new row: Mono adds that new row without
+    ''' RowsAdded, so it takes the current format here as RowsAdded gives it to the other rows.
+    ''' </summary>
+    Private Sub PolygonDataGrid_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles PolygonDataGrid.UserAddedRow
+        PolygonDataGrid_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.Row.Index, 1))
+    End Sub
 
     Public Function getGeometricFigure() As IGeometricFigure
 

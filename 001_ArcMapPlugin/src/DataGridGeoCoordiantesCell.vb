@@ -20,9 +20,12 @@ Public Class DataGridGeoCoordiantesCell
 	End Sub
 
 	Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As System.Windows.Forms.DataGridViewCellStyle)
-		MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
-
 		' The grid creates its editing control from EditType; it is configured here on every edit.
+		' Under Mono the text box cell's own InitializeEditingControl puts its text box in that
+		' control's place, so there the grid's control is configured without it.
+		If Type.GetType("Mono.Runtime") Is Nothing Then
+			MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+		End If
 		Dim ctrl As GeoCoordinateViewEditingControl = DataGridView.EditingControl
 
 		If ctrl Is Nothing Then

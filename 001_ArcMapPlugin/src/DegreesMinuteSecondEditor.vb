@@ -36,7 +36,8 @@ Class DegreesMinuteSecondEditor
 			' Minutes and seconds written back are truncated, so a value set here may read back
 			' slightly smaller in magnitude.
 			Dim dms As DegreesMinutesSeconds = GeoUtils.Convert_Degree(value)
-			Me.DeegreeTxtBox.Text = dms.Degrees
+			' The degree box carries the sign of a value between -1 and 0, as "-0".
+			Me.DeegreeTxtBox.Text = If(dms.Degrees = 0, dms.Sign, "") & dms.Degrees
 			Me.MinuteTextBox.Text = dms.Minutes
 			Me.SecondTextBox.Text = dms.Seconds
 		End Set

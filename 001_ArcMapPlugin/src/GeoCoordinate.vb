@@ -45,8 +45,8 @@ Friend Class GeoCoordinate
 
         Dim dmsVal As DegreesMinutesSeconds = GeoUtils.Convert_Degree(Me.DecimalDeegreeValue)
 
-        ' Formatted as D° M' S'' with a trailing space.
-        Return dmsVal.Degrees & "° " & dmsVal.Minutes & "' " & dmsVal.Seconds & "'' "
+        ' Formatted as D° M' S'' with a trailing space; the sign is written when the degrees are 0.
+        Return If(dmsVal.Degrees = 0, dmsVal.Sign, "") & dmsVal.Degrees & "° " & dmsVal.Minutes & "' " & dmsVal.Seconds & "'' "
     End Function
 
     ''' <summary>

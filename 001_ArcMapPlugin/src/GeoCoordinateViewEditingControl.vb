@@ -25,6 +25,8 @@ Friend Class GeoCoordinateViewEditingControl
 			Me.SelectAll()
 		End If
 		setEditModeAsDecimalDeegree(shouldEditAsDecimalDeegree)
+		' The visible field takes the focus, so that what is typed goes to it.
+		Me.SelectNextControl(Nothing, True, True, True, False)
 		' The cell is marked dirty as soon as editing starts, so the grid commits a value even if
 		' nothing is typed.
 		EditingControlDataGridView.NotifyCurrentCellDirty(True)
@@ -72,8 +74,9 @@ Friend Class GeoCoordinateViewEditingControl
 			Return DecimalDeegreeValue
 		End Get
 		Set(ByVal value As Object)
-			' The incoming value must convert to Double; CType throws for text that does not.
-			DecimalDeegreeValue = CType(value, Double)
+			' The incoming value is a Double or the text of GetEditingControlFormattedValue, decimal
+			' degrees or, in DMS mode, degrees-minutes-seconds; CType throws for other text.
+			DecimalDeegreeValue = If(CStr(value).Contains("°"), GeoUtils.Convert_Decimal(value), CType(value, Double))
 		End Set
 	End Property
 

@@ -15,11 +15,13 @@ Public Class GeoUtils
 			dms.Sign = "-"
 		End If
 
-		Dim m As Double = Math.Abs(Decimal_Deg - dms.Degrees) * 60
+		' Rounded before truncating, so that a whole minute or second held as a binary fraction
+		' (40' is 0.666...°) does not lose a second.
+		Dim m As Double = Math.Round(Math.Abs(Decimal_Deg - dms.Degrees) * 60, 9)
 
 		dms.Minutes = CInt(Math.Truncate(m))
 
-		dms.Seconds = CInt(Math.Truncate((m - dms.Minutes) * 60))
+		dms.Seconds = CInt(Math.Truncate(Math.Round((m - dms.Minutes) * 60, 6)))
 		Return dms
 
 	End Function
