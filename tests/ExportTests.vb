@@ -100,9 +100,12 @@ Public Class ExportTests
         Return Enumerable.Range(0, p_Points.PointCount).Select(Function(i) String.Format(Globalization.CultureInfo.InvariantCulture, "{0} {1}", p_Points.Point(i).X, p_Points.Point(i).Y)).ToArray()
     End Function
 
+    ''' <summary>The first two scenes' quicklooks are downloaded: the report shows them from its folder, the third the empty image.</summary>
     <Fact>
     Public Sub HtmlReportWithTheMapSnapshotAndTheTemplateImages()
         Dim l_Layer As String = Search()
+        Run(New UAOCmdQuickLook(), Choose(l_Layer))
+        File.Delete(Path.Combine(TestEnvironment.StorageDirectory, "images", k_Ids(2) & "0.jpg"))
         CType(Map, IActiveView).ScreenDisplay.DisplayTransformation.DeviceFrame = New ESRI.ArcGIS.esriSystem.tagRECT With {.right = 320, .bottom = 240}
         Dim l_Folder As String = NewFolder()
         Dim l_Name As String = "Res" & l_Layer.Replace(" ", "")
@@ -113,6 +116,8 @@ Public Class ExportTests
         Assert.DoesNotContain("@@", l_Html)
         Assert.Contains(l_Name & Path.DirectorySeparatorChar & l_Layer & ".jpg", l_Html)
         Assert.True(File.Exists(Path.Combine(l_Folder, l_Name, "ExportEmptyImg.jpg")))
+        Assert.All({k_Ids(0) & "1.jpg", k_Ids(1) & "2.jpg", "ExportEmptyImg.jpg"}, Sub(i) Assert.Contains("src=""" & l_Name & Path.DirectorySeparatorChar & i, l_Html))
+        Assert.True(File.Exists(Path.Combine(l_Folder, l_Name, k_Ids(0) & "1.jpg")))
         Using l_Snapshot As Drawing.Image = Drawing.Image.FromFile(Path.Combine(l_Folder, l_Name, l_Layer & ".jpg"))
             Assert.Equal(New Drawing.Size(320, 240), l_Snapshot.Size)
         End Using

@@ -73,11 +73,18 @@ Public Class SettingsTests
                     Assert.Equal({90, 0.5, 12.5}, {.AoiContraints.DefaultAcquisitionPeriodDays, .AoiContraints.MaxCloudCoverage, .IncidenceAngle.ToDegree})
                 End With
 
+                ' Default, then a change saved, then Default again: the defaults stay those of the default settings.
+                Dim l_Default As Action(Of Form) = Sub(f)
+                                                       Dialogs.Press("Default")(f)
+                                                       Dialogs.Press("Save")(f)
+                                                   End Sub
+                Dialogs.Answer(AddressOf l_Command.OnClick, l_Default)
                 Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
-                        Dialogs.Press("Default")(f)
+                        Dialogs.Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
                         Dialogs.Press("Save")(f)
                     End Sub)
+                Dialogs.Answer(AddressOf l_Command.OnClick, l_Default)
                 BSettings.GetInstance().Load()
                 With BSettings.GetInstance()
                     Assert.Equal({30, 0.3, 31.06}, {.AoiContraints.DefaultAcquisitionPeriodDays, .AoiContraints.MaxCloudCoverage, .IncidenceAngle.ToDegree})

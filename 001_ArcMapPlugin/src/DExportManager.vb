@@ -235,9 +235,10 @@ Public Class DExportManager
             oSceneParams.Add(GetKey(k_SceneShiftAlongTrack), "Not applicable")
         End If
 
-        ' Both this and SceneQuickLookURL come from the quicklook URL. In HTML output only this
-        ' one is replaced by a local copy when the URL names an existing file.
-        oSceneParams.Add(GetKey(k_SceneImgPath), ExportCriterias.SceneQuicklook.URL)
+        ' The scene's image file (its downloaded quicklook, else the empty image); in HTML output
+        ' it is replaced by a local copy when it names an existing file. SceneQuickLookURL below
+        ' keeps the quicklook URL.
+        oSceneParams.Add(GetKey(k_SceneImgPath), ExportCriterias.SceneQuicklook.ImgPath)
 
         Dim timeFormat As String = "hh:mm:ss"
 

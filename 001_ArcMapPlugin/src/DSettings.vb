@@ -827,8 +827,13 @@ Public Class DSettings : Implements IDSettings
 	''' </summary>
 	''' <remarks></remarks>
 	Public Sub ResetDefaultPreferences() Implements IDSettings.ResetDefaultPreferences
-		BSettings.GetInstance().AoiContraints = BSettings.GetInstance().DefaultAoiContraints
-		BSettings.GetInstance().IncidenceAngle = BSettings.GetInstance().DefaultIncidenceAngle
+		' Copies, so that the preferences changed and saved later leave the defaults as they are.
+		Dim DefaultAoi As IBAoiContraints = BSettings.GetInstance().DefaultAoiContraints
+		BSettings.GetInstance().AoiContraints = New BAoiContraints With {.AoiAreaMin = DefaultAoi.AoiAreaMin, .AoiAreaMax = DefaultAoi.AoiAreaMax,
+			.AoiNodeNumber = DefaultAoi.AoiNodeNumber, .MaxCloudCoverage = DefaultAoi.MaxCloudCoverage,
+			.AutoZoomlevel = DefaultAoi.AutoZoomlevel, .DefaultAcquisitionPeriodDays = DefaultAoi.DefaultAcquisitionPeriodDays}
+		Dim DefaultAngle As IBIncidenceAngle = BSettings.GetInstance().DefaultIncidenceAngle
+		BSettings.GetInstance().IncidenceAngle = New BIncidenceAngle(DefaultAngle.IncidenceAngleId, DefaultAngle.FromDegree, DefaultAngle.ToDegree)
 	End Sub
 
 	''' <summary>
