@@ -1,7 +1,8 @@
 ' Stand-in for ArcMap (ArcGIS Desktop): the host window. It does ArcMap's part and no more: it creates
 ' the application, its document and focus map, the plug-in's extension, toolbar, menus and commands
-' by name (as ArcMap does by ProgID), lists the plug-in's registered commands of its category (Customize >
-' Commands), sets the extension's state from the Extensions check box, polls Enabled, calls OnClick, hands mouse presses on the map to the current tool, shows the status bar, and
+' by name (as ArcMap does by ProgID), lists the plug-in's registered commands of its category
+' (Customize > Commands), sets the extension's state from the Extensions check box, polls Enabled,
+' calls OnClick, hands mouse presses on the map to the current tool, shows the status bar, and
 ' raises the document's BeforeCloseDocument, and calls Shutdown.
 Imports System.Reflection
 
@@ -52,7 +53,7 @@ Public Class HostWindow
         l_Menu.Items.AddRange({l_File, l_Customize})
         ' The commands that register themselves in a category (ComRegisterFunction), those of category ArcMapPlugin.
         For Each l_Type In m_Plugin.GetExportedTypes()
-            If l_Type.IsAbstract OrElse Not GetType(ICommand).IsAssignableFrom(l_Type) OrElse
+            If Not GetType(ICommand).IsAssignableFrom(l_Type) OrElse
                Not l_Type.GetMethods().Any(Function(m) m.IsDefined(GetType(Runtime.InteropServices.ComRegisterFunctionAttribute), False)) Then Continue For
             Dim l_Command As ICommand = Create(l_Type.FullName)
             If l_Command.Category = "ArcMapPlugin" Then l_Commands.DropDownItems.Add(CommandItem(l_Command, New ToolStripMenuItem()))
@@ -102,15 +103,15 @@ Public Class HostWindow
                 Dim l_Drop As New ToolStripDropDownButton()
                 AddItems(l_Object, l_Drop.DropDownItems)
                 l_Item = l_Drop
+                m_Items(l_Item) = l_Object
             Else
                 l_Item = CommandItem(l_Object, If(p_Items Is m_ToolBar.Items, New ToolStripButton(), New ToolStripMenuItem()))
             End If
-            m_Items(l_Item) = l_Object
             p_Items.Add(l_Item)
         Next
     End Sub
 
-    ''' <summary>p_Item as the command's button or menu item: its image, click and status bar message.</summary>
+    ''' <summary>p_Item as the command's button or menu item, kept for Redraw and Poll: its image, click and status bar message.</summary>
     Private Function CommandItem(ByVal p_Command As ICommand, ByVal p_Item As ToolStripItem) As ToolStripItem
         p_Item.Image = CommandImage(p_Command)
         p_Item.DisplayStyle = If(p_Item.Image Is Nothing OrElse TypeOf p_Item Is ToolStripMenuItem, ToolStripItemDisplayStyle.ImageAndText, ToolStripItemDisplayStyle.Image)
