@@ -121,10 +121,15 @@ Public Class AOITests
     Public Sub TypedCoordinatesMakeTheAOI(ByVal p_Tab As Integer)
         Using l_Dialogs As New Dialogs(Sub(f)
                                            Dialogs.Find(Of TabControl)(f, "TabControls").SelectedIndex = p_Tab
-                                           Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", "42", "10", "RectBottomRightLatLngGeoCoordinate", "40", "12", "PointLatLngGeoCoordinate", "45", "5"}
+                                           Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", "42", "-0.5", "RectBottomRightLatLngGeoCoordinate", "40", "12", "PointLatLngGeoCoordinate", "45", "5"}
                                            For i = 0 To 6 Step 3
                                                Dialogs.Find(Of Control)(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
-                                               Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 2)
+                                               ' Typed key by key, each key added to the box's text as it stands.
+                                               Dim l_Long = Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox")
+                                               l_Long.Text = ""
+                                               For Each l_Key In l_Values(i + 2)
+                                                   l_Long.Text &= l_Key
+                                               Next
                                            Next
                                            Dialogs.Find(Of Control)(f, "DblPointRadius").Text = "10"
                                            If p_Tab = 1 Then
@@ -148,7 +153,7 @@ Public Class AOITests
         End Using
         Dim l_Lat = 10 / 111.06, l_Lon = l_Lat / Math.Cos(Math.PI / 4)
         Select Case p_Tab
-            Case 0 : AssertAOI(10, 40, 12, 42)
+            Case 0 : AssertAOI(-0.5, 40, 12, 42)
             Case 1 : AssertAOI(-0.5, 40, 10, 40 + 40 / 60)
             Case 2 : AssertAOI(5 - l_Lon, 45 - l_Lat, 5 + l_Lon, 45 + l_Lat)
         End Select

@@ -16,8 +16,8 @@ Public Class DBLTextBox
     ' ------------------------------------------------------------------------------
     Private Sub DBLTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.TextChanged
 
-        ' A lone "-" is left untouched so a negative number can be typed.
-        If Len(Me.Text) > 0 AndAlso Not Me.Text.Equals("-") Then
+        ' A lone "-" or "-0" is left untouched so a negative number (also one between -1 and 0) can be typed.
+        If Len(Me.Text) > 0 AndAlso Not Me.Text.Equals("-") AndAlso Not Me.Text.Equals("-0") Then
             Try
                 ' True for two or more separators in total, e.g. "1.2." or "1,2.".
                 Dim isMore2ComasOrDot As Boolean = StringUtils.countChar(Me.Text, "."c) + StringUtils.countChar(Me.Text, ","c) > 1
