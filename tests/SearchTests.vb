@@ -176,6 +176,10 @@ Public Class SearchTests
         Assert.Equal({"ES", "FR"}, l_Layers.Keys.OrderBy(Function(k) k))
         Assert.Equal({1, 2, 6, 8, 10, 14, 16}, Column(l_Layers("FR").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).OrderBy(Function(i) i))
         Assert.Equal({22, 26, 27}, Column(l_Layers("ES").FeatureClass, "remoteSensing_id").Select(Function(v) CInt(Right(CStr(v), 2))).OrderBy(Function(i) i))
+        ' The country search leaves the process's certificate check on: a certificate with an
+        ' untrusted root is refused, one without problem accepted.
+        Assert.False(System.Net.ServicePointManager.CertificatePolicy.CheckValidationResult(Nothing, Nothing, Nothing, &H800B0109))
+        Assert.True(System.Net.ServicePointManager.CertificatePolicy.CheckValidationResult(Nothing, Nothing, Nothing, 0))
     End Sub
 
     <Fact>

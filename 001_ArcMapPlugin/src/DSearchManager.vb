@@ -23,7 +23,7 @@ Public Class DSearchManager
 
         If criterias.IsASearchByCountry Then
 
-            ' ADM use a certificate - We ignore it in this sample
+            ' ADM use a certificate - it must be valid
             System.Net.ServicePointManager.CertificatePolicy = New MyPolicy
 
             Dim l_RequestBaseURL As String
@@ -87,7 +87,14 @@ Public Class DSearchManager
 
                     Dim sr As IO.StreamReader = New IO.StreamReader(newStream)
 
-                    Dim result As String = sr.ReadToEnd
+                    Dim result As String
+                    Try
+                        result = sr.ReadToEnd
+                    Finally
+                        sr.Close()
+                        newStream.Close()
+                        resp.Close()
+                    End Try
                     l_LastResponseStartIndex = l_StartPageNumber
 
                     l_RequestURL_LastReq = HttpUtility.UrlDecode(BSettings.GetInstance.ADMCatalogBaseUrl) & "&acquisitionDate=1950-01-01,1950-01-02"
@@ -96,10 +103,6 @@ Public Class DSearchManager
                     l_bContinue = ParseADMJsonObject(result, l_ResultManager)
 
                     Console.WriteLine(result)
-                    sr.Close()
-                    newStream.Close()
-
-                    resp.Close()
 
                     l_StartPageNumber += 1
                 Catch ex As Exception
@@ -416,7 +419,9 @@ Public Class DSearchManager
 
                     Dim lb_ValidReply As Boolean = myHttpWebResponse.StatusDescription.Equals("OK")
                     If Not lb_ValidReply Then
-                        Throw New BException(BLanguageManager.GetInstance.GetValue("ErrMsg.RequestError") & myHttpWebResponse.StatusDescription & vbCrLf & strParamXML)
+                        Dim l_StatusDescription As String = myHttpWebResponse.StatusDescription
+                        myHttpWebResponse.Close()
+                        Throw New BException(BLanguageManager.GetInstance.GetValue("ErrMsg.RequestError") & l_StatusDescription & vbCrLf & strParamXML)
                     End If
 
                     'We read to the end of the stream
