@@ -94,6 +94,10 @@ Public Class AOITests
     Public Sub DrawingAPolygonMakesTheAOI()
         Draw(New UAOCmdDrawPolyAOI(), 0, 0, 0, 2, 1, 2, 1, 1, 2, 1, 2, 0)
         AssertAOI(0, 0, 2, 2, BoxKm2(0, 0, 2, 1) + BoxKm2(0, 1, 1, 2))
+        ' The AOI's outline as drawing points: one per vertex, no more.
+        Dim l_Shape As IGeometry = CType(UAOMapServices.GetLayer(Document, "AOI"), IFeatureLayer).FeatureClass.Search(Nothing, False).NextFeature().Shape
+        Dim l_Vertices = CType(l_Shape, IPointCollection)
+        Assert.Equal(Enumerable.Range(0, l_Vertices.PointCount).Select(Function(i) New System.Drawing.PointF(CSng(l_Vertices.Point(i).X), CSng(l_Vertices.Point(i).Y))), UAOMapServices.GeometryToPoints(l_Shape))
     End Sub
 
     <Fact>
@@ -112,16 +116,22 @@ Public Class AOITests
     ''' <summary>
     ''' Each tab of the coordinates dialog. The polygon's cells are typed in their editors: a point
     ''' in decimal degrees, three in degrees-minutes-seconds (40° 40', -0° 30', two in the grid's
-    ''' new rows), a cell opened again, and the grid shown in decimal degrees again.
+    ''' new rows), a cell opened again, and the grid shown in decimal degrees again. A rectangle
+    ''' (top-left and bottom-right latitude and longitude) over the 180th meridian stays the narrow
+    ''' box across it; a latitude beyond a pole stops at the pole.
     ''' </summary>
     <Theory>
     <InlineData(0)>
     <InlineData(1)>
     <InlineData(2)>
-    Public Sub TypedCoordinatesMakeTheAOI(ByVal p_Tab As Integer)
+    <InlineData(0, "41 170 40 -170", "170 40 190 41")>
+    <InlineData(0, "95 0 89 1", "0 89 1 90")>
+    <InlineData(0, "-89 0 -95 1", "0 -90 1 -89")>
+    Public Sub TypedCoordinatesMakeTheAOI(ByVal p_Tab As Integer, Optional ByVal p_Rectangle As String = "42 -0.5 40 12", Optional ByVal p_Box As String = "-0.5 40 12 42")
+        Dim l_Rectangle = p_Rectangle.Split(" "c)
         Using l_Dialogs As New Dialogs(Sub(f)
                                            Dialogs.Find(Of TabControl)(f, "TabControls").SelectedIndex = p_Tab
-                                           Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", "42", "-0.5", "RectBottomRightLatLngGeoCoordinate", "40", "12", "PointLatLngGeoCoordinate", "45", "5"}
+                                           Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", l_Rectangle(0), l_Rectangle(1), "RectBottomRightLatLngGeoCoordinate", l_Rectangle(2), l_Rectangle(3), "PointLatLngGeoCoordinate", "45", "5"}
                                            For i = 0 To 6 Step 3
                                                Dialogs.Find(Of Control)(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
                                                ' Typed key by key, each key added to the box's text as it stands.
@@ -152,11 +162,41 @@ Public Class AOITests
             Assert.Empty(l_Dialogs.Unexpected)
         End Using
         Dim l_Lat = 10 / 111.06, l_Lon = l_Lat / Math.Cos(Math.PI / 4)
+        Dim l_Box = p_Box.Split(" "c).Select(Function(v) Double.Parse(v, Globalization.CultureInfo.InvariantCulture)).ToArray()
         Select Case p_Tab
-            Case 0 : AssertAOI(-0.5, 40, 12, 42)
+            Case 0 : AssertAOI(l_Box(0), l_Box(1), l_Box(2), l_Box(3))
             Case 1 : AssertAOI(-0.5, 40, 10, 40 + 40 / 60)
             Case 2 : AssertAOI(5 - l_Lon, 45 - l_Lat, 5 + l_Lon, 45 + l_Lat)
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' The centroid of the AOI's own polygon, whichever way its ring runs (longitude, latitude
+    ''' pairs; the square of longitudes 2 to 4 and latitudes 4 to 6).
+    ''' </summary>
+    <Theory>
+    <InlineData("2 4 4 4 4 6 2 6")>
+    <InlineData("2 4 2 6 4 6 4 4")>
+    Public Sub ThePolygonsCentroidIsItsMiddleInEitherDirection(ByVal p_LonLat As String)
+        Dim l_Values = p_LonLat.Split(" "c).Select(Function(v) CDbl(v)).ToArray()
+        Dim l_Polygon As New ArcMapPlugin.Polygon()
+        For i = 0 To l_Values.Length - 1 Step 2
+            l_Polygon.Add(New LatLng(l_Values(i + 1), l_Values(i)))
+        Next
+        Dim l_Centroid = l_Polygon.FindCentroid()
+        Assert.Equal({5.0, 3.0}, {l_Centroid.Latitude, l_Centroid.Longitude}, Function(x, y) Math.Abs(x - y) < 0.00001)
+    End Sub
+
+    ''' <summary>
+    ''' A polygon read from text: its second values gain 360 where they are negative only when the
+    ''' ring crosses the 180th meridian.
+    ''' </summary>
+    <Theory>
+    <InlineData("0,-100,5,10,10,-100", "-100 10 -100")>
+    <InlineData("0,170,5,-170,10,170", "170 190 170")>
+    Public Sub APolygonFromTextShiftsOnlyOverThe180thMeridian(ByVal p_Text As String, ByVal p_Second As String)
+        Dim l_Polygon As New ArcMapPlugin.Polygon(p_Text, ",")
+        Assert.Equal(p_Second.Split(" "c).Select(Function(v) CDbl(v)), l_Polygon.Points.Select(Function(p) p.Longitude))
     End Sub
 
     <Fact>

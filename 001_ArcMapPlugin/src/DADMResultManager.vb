@@ -209,7 +209,7 @@ Public Class DADMResultManager
         If Not (pJsonObject Is Nothing) Then
             Dim geometryType As String = pJsonObject.Item("type")
             Dim coords As JsonArray = CType(pJsonObject.Item("coordinates"), JsonArray)
-            Dim strCoords As String = coords.ToString()
+            Dim strCoords As String = If(coords Is Nothing, "", coords.ToString())
             If geometryType = "Polygon" Then
                 ' Each ring (outer ring and holes) becomes its own ring of the result, as for a
                 ' MultiPolygon member.

@@ -42,11 +42,11 @@ Public Class Polygon
             End If
         Next
 
-        ' cumul becomes 360 only when the second values straddle zero and the absolute value
-        ' of minY exceeds 90. Each negative second value is then raised by 360, so -170
-        ' becomes 190.
+        ' cumul becomes 360 only when the second values straddle zero and the absolute values
+        ' of both minY and maxY exceed 90. Each negative second value is then raised by 360, so
+        ' -170 becomes 190.
         If minY < 0 And maxY > 0 Then
-            If Math.Min(Math.Abs(minY), Math.Abs(minY)) > 90 Then
+            If Math.Min(Math.Abs(minY), Math.Abs(maxY)) > 90 Then
                 cumul = 360
             End If
         End If
@@ -178,10 +178,11 @@ Public Class Polygon
         ' Divide by 6 times the polygon's area.
 
         area = SignedPolygonArea(pointsAr)
-        ' A ring with zero area makes these Single divisions give NaN or infinity, not an
-        ' exception.
-        X /= (6 * area)
-        Y /= (6 * area)
+        ' The sums already change sign with the ring's direction, so they are divided by the
+        ' area's size. A ring with zero area makes these Single divisions give NaN or infinity,
+        ' not an exception.
+        X /= (6 * Math.Abs(area))
+        Y /= (6 * Math.Abs(area))
 
         ' If the signed area is positive, reverse the signs.
         If area > 0 Then

@@ -67,21 +67,27 @@ Public Class Quadrangle
         bottomRightCopy.Longitude = BottomRight.Longitude
 
         If CheckLimits Then
+            ' Each latitude is kept within both poles: the rectangle tab passes the northern
+            ' corner as TopLeft, the point tools pass the southern one.
             If topleftCopy.Latitude < -90 Then
                 topleftCopy.Latitude = -90
+            ElseIf topleftCopy.Latitude > 90 Then
+                topleftCopy.Latitude = 90
             End If
             If topleftCopy.Longitude < -180 Then
                 topleftCopy.Longitude = -180
             End If
             If bottomRightCopy.Latitude > 90 Then
                 bottomRightCopy.Latitude = 90
+            ElseIf bottomRightCopy.Latitude < -90 Then
+                bottomRightCopy.Latitude = -90
             End If
             If bottomRightCopy.Longitude > 180 Then
                 bottomRightCopy.Longitude = 180
             End If
         End If
         ' A longitude span over 300° is taken as crossing the 180° meridian. In that case 360
-        ' is added to every corner's longitude.
+        ' is added to each negative corner longitude, so 170 and -170 give 170 and 190.
         If Math.Abs(topleftCopy.Longitude - bottomRightCopy.Longitude) > 300 Then
             Cumul = 360
         End If
@@ -90,10 +96,10 @@ Public Class Quadrangle
         ' corners take BottomRight's. Left corners take TopLeft's longitude and right corners
         ' take BottomRight's.
         Dim rectangle As IQuadrangle = New Quadrangle()
-        rectangle.UpperLeftPoint = New LatLng(topleftCopy.Latitude, topleftCopy.Longitude + Cumul)
-        rectangle.UpperRightPoint = New LatLng(topleftCopy.Latitude, bottomRightCopy.Longitude + Cumul)
-        rectangle.LowerLeftPoint = New LatLng(bottomRightCopy.Latitude, topleftCopy.Longitude + Cumul)
-        rectangle.LowerRightPoint = New LatLng(bottomRightCopy.Latitude, bottomRightCopy.Longitude + Cumul)
+        rectangle.UpperLeftPoint = New LatLng(topleftCopy.Latitude, topleftCopy.Longitude + If(topleftCopy.Longitude < 0, Cumul, 0))
+        rectangle.UpperRightPoint = New LatLng(topleftCopy.Latitude, bottomRightCopy.Longitude + If(bottomRightCopy.Longitude < 0, Cumul, 0))
+        rectangle.LowerLeftPoint = New LatLng(bottomRightCopy.Latitude, topleftCopy.Longitude + If(topleftCopy.Longitude < 0, Cumul, 0))
+        rectangle.LowerRightPoint = New LatLng(bottomRightCopy.Latitude, bottomRightCopy.Longitude + If(bottomRightCopy.Longitude < 0, Cumul, 0))
         Return rectangle
     End Function
 

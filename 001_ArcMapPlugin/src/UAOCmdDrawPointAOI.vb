@@ -108,6 +108,8 @@ Public Class UAOCmdDrawPointAOI
         RubberPoint = New RubberPointClass
         ' TrackNew waits for the user's click and returns the point in map coordinates.
         PointA = RubberPoint.TrackNew(ScreenDisp, ScreenMarker)
+        ' A cancelled click gives Nothing, and so no AOI.
+        If PointA Is Nothing Then Return Nothing
         ' The map's spatial reference is attached so the point is read in the map's coordinate
         ' system.
         PointA.SpatialReference = m_Map.SpatialReference

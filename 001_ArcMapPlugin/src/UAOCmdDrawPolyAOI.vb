@@ -99,8 +99,8 @@ Public Class UAOCmdDrawPolyAOI
         RubberFrame = New RubberPolygonClass
         geom = RubberFrame.TrackNew(ScreenDisp, ScreenSymbol)
         ' The map's spatial reference is attached so the converted polygon carries the map's
-        ' coordinate system.
-        geom.SpatialReference = m_Map.SpatialReference
+        ' coordinate system. A cancelled drawing gives Nothing, and so no AOI.
+        If geom IsNot Nothing Then geom.SpatialReference = m_Map.SpatialReference
         ' The drawn shape is passed to ConvertPolygon and the result is returned as it is.
         createdGeometricFigure = ArcGISWrapper.ConvertPolygon(geom)
 

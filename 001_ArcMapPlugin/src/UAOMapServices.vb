@@ -1370,8 +1370,8 @@ Public Class UAOMapServices
         ' then throws on PointCount.
         tmpIPointCollection = CType(p_Geometry, ESRI.ArcGIS.Geometry.IPointCollection)
 
-        'set the array to length (PointCollection.PointCount + 1)
-        ReDim tmpGeometryPoints(0 To tmpIPointCollection.PointCount)
+        'set the array to length (PointCollection.PointCount)
+        ReDim tmpGeometryPoints(0 To tmpIPointCollection.PointCount - 1)
 
         For i = 0 To tmpIPointCollection.PointCount - 1
             tmpIPoint = tmpIPointCollection.Point(i)
