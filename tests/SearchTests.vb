@@ -166,6 +166,11 @@ Public Class SearchTests
         Dim l_App = Host()
         Dim l_File As String = Path.Combine(TestEnvironment.Home, "countries.txt")
         File.WriteAllLines(l_File, {"FR", "ES", "DE"}.Select(Function(c) c & vbTab & "1" & vbTab & "2000-01-01,2099-12-31" & vbTab & "10" & vbTab & "20"))
+        ' The button that browses for the file lies whole on its tab, at the form's own size.
+        Using l_Form As New Search()
+            Dim l_Browse As Button = Dialogs.Find(Of Button)(l_Form, "CountryCoverageButton")
+            Assert.True(l_Browse.Width > 0 AndAlso l_Browse.Parent.ClientRectangle.Contains(l_Browse.Bounds))
+        End Using
         Using l_Dialogs As New Dialogs(Fill(2, Sub(f) Dialogs.Find(Of TextBox)(f, "CountryCoverageTextBox").Text = l_File), Dialogs.Press("No"), Dialogs.Press("OK"))
             Search(l_App).OnClick()
             Assert.Empty(l_Dialogs.Unexpected)
@@ -183,12 +188,30 @@ Public Class SearchTests
         Dim l_App = Host()
         SetAoi()
         Dim l_Texts As New List(Of String)
-        Dialogs.Answer(AddressOf Search(l_App).OnClick, Fill(3, p_From:=-150), Read(l_Texts))
+        Dim l_Margin As String() = Nothing
+        ' A number too long for an integer, typed in a margin, leaves the margin as it was.
+        Dialogs.Answer(AddressOf Search(l_App).OnClick, Fill(3, Sub(f)
+                                                                   Dim l_Box As TextBox = Dialogs.Find(Of TextBox)(f, "MarginWidthIntTextBox")
+                                                                   Dim l_Before As String = l_Box.Text
+                                                                   l_Box.Text = "12345678901"
+                                                                   l_Margin = {l_Before, l_Box.Text}
+                                                               End Sub, p_From:=-150), Read(l_Texts))
+        Assert.Equal(l_Margin(0), l_Margin(1))
         Assert.Matches("DeliveryTicket : CCO-\S+\r\nProcessingStatus : IN_PROGRESS \(1 datastrips\)\r\nAvailabilityForecast : \S+", l_Texts.Single())
         Dim l_Folder = Directory.GetFiles(TestEnvironment.StorageDirectory, "response.txt", SearchOption.AllDirectories).Select(Function(p) Path.GetDirectoryName(p)).Max()
         Assert.Contains("<cat:MissionSatellite>PHR</cat:MissionSatellite>", File.ReadAllText(Path.Combine(l_Folder, "request.xml")))
         Assert.Contains("cat:DeliveryTicket", File.ReadAllText(Path.Combine(l_Folder, "response.xml")))
         Assert.Equal(l_Texts.Single(), File.ReadAllText(Path.Combine(l_Folder, "response.txt")))
+    End Sub
+
+    ''' <summary>The unsigned integer box, which no form of these jobs holds yet, goes back to its last number as the margin boxes do.</summary>
+    <Fact>
+    Public Sub AnUnsignedIntegerBoxRefusesANumberTooLongForAnInteger()
+        Using l_Box As New UIntTextBox()
+            l_Box.Text = "12"
+            l_Box.Text = "12345678901"
+            Assert.Equal("12", l_Box.Text)
+        End Using
     End Sub
 
     <Fact>

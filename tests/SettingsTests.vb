@@ -59,18 +59,29 @@ Public Class SettingsTests
                         Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "90"
                         Dialogs.Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
                         Dialogs.Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 3
-                        Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox").Text = "12.5"
+                        ' Typed key by key, each key added to the box's text as it stands.
+                        Dim l_Maximum As TextBox = Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox")
+                        l_Maximum.Text = ""
+                        For Each l_Key In "12.05"
+                            l_Maximum.Text &= l_Key
+                        Next
                         Dialogs.Press("Save")(f)
                     End Sub)
-                Assert.Equal({0.5, 12.5, 90}, {l_Criterias.MaxCloudCoverage, l_Criterias.MaxIncidence, (Date.Today - l_Criterias.StartDate.Date).TotalDays})
+                Assert.Equal({0.5, 12.05, 90}, {l_Criterias.MaxCloudCoverage, l_Criterias.MaxIncidence, (Date.Today - l_Criterias.StartDate.Date).TotalDays})
+                ' The specified entry, chosen again after another, still lets its maximum be typed.
+                Dim l_Typable As Boolean = False
                 Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "7"
+                        Dialogs.Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 0
+                        Dialogs.Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 3
+                        l_Typable = Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox").Enabled
                         Dialogs.Press("Cancel")(f)
                     End Sub)
+                Assert.True(l_Typable)
                 BSettings.GetInstance().Load()
                 With BSettings.GetInstance()
-                    Assert.Equal({90, 0.5, 12.5}, {.AoiContraints.DefaultAcquisitionPeriodDays, .AoiContraints.MaxCloudCoverage, .IncidenceAngle.ToDegree})
+                    Assert.Equal({90, 0.5, 12.05}, {.AoiContraints.DefaultAcquisitionPeriodDays, .AoiContraints.MaxCloudCoverage, .IncidenceAngle.ToDegree})
                 End With
 
                 ' Default, then a change saved, then Default again: the defaults stay those of the default settings.
@@ -185,7 +196,7 @@ Public Class SettingsTests
                 Dialogs.Answer(AddressOf l_Command.OnClick,
                     Sub(f)
                         Dim l_Port As TextBox = Dialogs.Find(Of TextBox)(f, "PortTextBox")
-                        For Each l_Text As String In {"3128", "70000", "80a"}
+                        For Each l_Text As String In {"3128", "70000", "80a", "12345678901"}
                             l_Port.Text = l_Text
                         Next
                         l_PortShown = l_Port.Text

@@ -61,7 +61,7 @@ Public Class AOIfromXY
 
 
         'Modify the label indicating the coordiantes format and precision expected
-        Dim DDMS As String = "DecimalDegree"
+        Dim DDMS As String = If(Me.dmsRadBtn.Checked, "DMS", "DecimalDegree")
         Me.LabelDescCoordFormat.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordFormat" & DDMS)
         Me.LabelDescCoordPrecision.Text = BLanguageManager.GetInstance().GetValue("AOILabelDescCoordPrecision" & DDMS)
 
@@ -140,25 +140,28 @@ Public Class AOIfromXY
     Private Sub PolygonDataGrid_RowsAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles PolygonDataGrid.RowsAdded
         ' New rows take the format currently selected, so added points match the existing ones.
         Dim DisplayInDMS As Boolean = dmsRadBtn.Checked
-        If DisplayInDMS Then
-            Me.PolygonDataGrid.Rows(e.RowIndex).Cells(0).Value = "0° 0' 0''"
-            Me.PolygonDataGrid.Rows(e.RowIndex).Cells(1).Value = "0° 0' 0''"
-        Else
-            Me.PolygonDataGrid.Rows(e.RowIndex).Cells(0).Value = 0
-            Me.PolygonDataGrid.Rows(e.RowIndex).Cells(1).Value = 0
-        End If
-
-        For i As Integer = 0 To PolygonDataGrid.ColumnCount - 1
-            Dim cell As DataGridGeoCoordiantesCell = PolygonDataGrid.Rows(e.RowIndex).Cells(i)
-            cell.EditAsDecimalDeegree = Not DisplayInDMS
-
-            If i = 0 Then 'Latitude
-                cell.MinValue = -90
-                cell.MaxValue = 90
+        ' One event may add several rows (Init sets RowCount), so each of them is set.
+        For l_Row As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
+            If DisplayInDMS Then
+                Me.PolygonDataGrid.Rows(l_Row).Cells(0).Value = "0° 0' 0''"
+                Me.PolygonDataGrid.Rows(l_Row).Cells(1).Value = "0° 0' 0''"
             Else
-                'No constraint for longitude
+                Me.PolygonDataGrid.Rows(l_Row).Cells(0).Value = 0
+                Me.PolygonDataGrid.Rows(l_Row).Cells(1).Value = 0
             End If
-        Next
+
+            For i As Integer = 0 To PolygonDataGrid.ColumnCount - 1
+                Dim cell As DataGridGeoCoordiantesCell = PolygonDataGrid.Rows(l_Row).Cells(i)
+                cell.EditAsDecimalDeegree = Not DisplayInDMS
+
+                If i = 0 Then 'Latitude
+                    cell.MinValue = -90
+                    cell.MaxValue = 90
+                Else
+                    'No constraint for longitude
+                End If
+            Next
+        Next l_Row
     End Sub
 
     ''' <summary>

@@ -65,7 +65,8 @@ Public Class AngleOfIncidenceUC
 
     Public Property SelectedAngleOfIncidence() As IBIncidenceAngle
         Get
-            Dim incidence As BIncidenceAngle = AngleOfIncidenceComboBox.SelectedItem
+            ' A copy, so that the typed maximum leaves the list's entry as it is.
+            Dim incidence As BIncidenceAngle = New UIncidenceAngle(CType(AngleOfIncidenceComboBox.SelectedItem, BIncidenceAngle))
             If AngleOfIncidenceToTextBox.Text.Length > 0 Then
                 incidence.ToDegree = NumberUtils.ToDouble(AngleOfIncidenceToTextBox.Text)
             End If

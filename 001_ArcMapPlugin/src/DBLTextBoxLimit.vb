@@ -34,13 +34,14 @@ Public Class DBLTextBoxLimit
                     Return
                 End If
 
-                ' Unlike DBLTextBox, a trailing zero is not protected here, so "1.0" is rewritten
-                ' as "1".
+                ' As in DBLTextBox, a decimal ending in zero is kept as typed, since "1.0" rewritten
+                ' as "1" would never let the user type "1.05".
+                Dim isDecimalEndingWithZero As Boolean = StringUtils.countChar(Me.Text, "."c) + StringUtils.countChar(Me.Text, ","c) > 0 AndAlso Me.Text.EndsWith("0")
                 Dim value As Double = NumberUtils.ToDouble(Me.Text)
 
                 If value >= Me.minValue AndAlso value <= Me.maxValue Then
                     ' Writing Text raises TextChanged again with the reformatted value.
-                    Me.Text = value
+                    If Not isDecimalEndingWithZero Then Me.Text = value
                     Me.oldTextBox1Value = Me.Text
                     Me.Select(Len(Me.Text), 0)
                 Else

@@ -17,7 +17,7 @@ Public Class DataGridGeoCoordiantesColumn
 		Set(value As DataGridViewCell)
 			' Accepts DataGridGeoCoordiantesCell itself or one of its base types as the template.
 			' A type derived from it fails the check.
-			If Not value Is Nothing And value.GetType.IsAssignableFrom(GetType(DataGridGeoCoordiantesCell)) Then
+			If Not value Is Nothing AndAlso value.GetType.IsAssignableFrom(GetType(DataGridGeoCoordiantesCell)) Then
 				MyBase.CellTemplate = value
 			Else
 				Throw New InvalidCastException("Must be a CustomCheckBoxCell object!")

@@ -33,6 +33,8 @@ Public Class IntTextBox
                 oldTextBox1Value = temp
             Catch ex As InvalidCastException
                 getBackToOldTextBox()
+            Catch ex As OverflowException
+                getBackToOldTextBox()
             End Try
 
         End If

@@ -17,6 +17,8 @@ Public Class MinuteTextBox
                 End If
             Catch ex As InvalidCastException
                 getBackToOldTextBox()
+            Catch ex As OverflowException
+                getBackToOldTextBox()
             End Try
         End If
     End Sub

@@ -18,6 +18,8 @@ Public Class PortTextBox
                 End If
             Catch ex As InvalidCastException
                 getBackToOldTextBox()
+            Catch ex As OverflowException
+                getBackToOldTextBox()
             End Try
         End If
     End Sub

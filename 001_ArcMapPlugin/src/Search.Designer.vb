@@ -351,7 +351,7 @@ Partial Class Search
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CountryCoverageButton.Location = New System.Drawing.Point(445, 465)
         Me.CountryCoverageButton.Name = "CountryCoverageButton"
-        Me.CountryCoverageButton.Size = New System.Drawing.Size(0, 20)
+        Me.CountryCoverageButton.Size = New System.Drawing.Size(40, 20)
         Me.CountryCoverageButton.TabIndex = 15
         Me.CountryCoverageButton.Text = "..."
         Me.CountryCoverageButton.UseVisualStyleBackColor = True

@@ -16,6 +16,8 @@ Public Class SecondTextBox
                 End If
             Catch ex As InvalidCastException
                 getBackToOldTextBox()
+            Catch ex As OverflowException
+                getBackToOldTextBox()
             End Try
         End If
     End Sub

@@ -19,6 +19,8 @@ Public Class UIntTextBox
                 oldTextBox1Value = CInt(Me.Text)
             Catch ex As InvalidCastException
                 getBackToOldTextBox()
+            Catch ex As OverflowException
+                getBackToOldTextBox()
             End Try
         End If
 
