@@ -216,6 +216,7 @@ Public Class AOITests
         Assert.Equal(0, CType(l_Class, ITable).RowCount(Nothing))
         Assert.Null(UAOMapServices.GetLayerRecursive(Document, "AOI"))
         Assert.False(BActiveAOIManager.GetInstance().AOIisSet)
+        Assert.Null(BActiveAOIManager.GetInstance().GetPreviousAOIGeometry(CType(l_Class, IDataset).Workspace.PathName))
         Map.Extent.PutCoords(-180, -90, 180, 90)
         Click(New UAOCmdZoomToAOI())
         Assert.Equal(360.0, Map.Extent.Width)

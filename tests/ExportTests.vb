@@ -160,6 +160,34 @@ Public Class ExportTests
         Assert.True(TestEnvironment.Logged("xdg-open.log", "file:///" & l_Csv))
     End Sub
 
+    ''' <summary>A scene acquired at 14:30 exported with the format named in any case.</summary>
+    <Theory>
+    <InlineData("HTML", ".html")>
+    <InlineData("htm", ".html")>
+    <InlineData("kml", ".kml")>
+    <InlineData("kmz", ".kmz")>
+    Public Sub ExportsOfAnyFormatCaseFillTheSceneAndItsAcquisitionTime(ByVal p_Format As String, ByVal p_Extension As String)
+        TestEnvironment.Prepare()
+        Dim l_Footprint As New Quadrangle With {.UpperLeftPoint = New LatLng(43.875, 1.04), .UpperRightPoint = New LatLng(43.875, 1.84), .LowerRightPoint = New LatLng(43.325, 1.84), .LowerLeftPoint = New LatLng(43.325, 1.04)}
+        Dim l_Scene As New BExportSceneCriteria With {.SceneReference = k_Ids(0), .SceneSatelliteName = "SPOT6", .SceneAcquisitionDate = New Date(2024, 5, 1, 14, 30, 0), .SceneCentrePoint = New LatLng(43.6, 1.44), .SceneCoordinates = l_Footprint}
+        l_Scene.SceneQuicklook.Bounds = l_Footprint.getRectangleContainer()
+        Dim l_Scenes As New BExportScenes With {.ResultID = "DALI 20240501 143000", .ResultDate = Date.Now, .SatName = "DALI"}
+        l_Scenes.getScenesCriterias().Add(l_Scene)
+        Dim l_File As String = BExportScenesManager.GetInstance().ExportScenesAs(l_Scenes, p_Format, NewFolder())
+        Assert.Equal(p_Extension, Path.GetExtension(l_File))
+        Dim l_Text As String
+        If p_Extension = ".kmz" Then
+            Using l_Zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(l_File), l_Reader As New StreamReader(l_Zip(0).OpenReader())
+                l_Text = l_Reader.ReadToEnd()
+            End Using
+        Else
+            l_Text = File.ReadAllText(l_File)
+        End If
+        Assert.Contains(k_Ids(0), l_Text)
+        Assert.Contains(">14:30:00<", l_Text)
+        Assert.DoesNotContain("@@", l_Text)
+    End Sub
+
     ''' <summary>Each export with no result layer to choose, then with a result layer and a missing folder.</summary>
     <Theory>
     <InlineData(GetType(UAOCmdHTMLExport))>

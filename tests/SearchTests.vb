@@ -209,7 +209,9 @@ Public Class SearchTests
         Assert.Equal({"AOI " & l_Suffix, "DALI " & l_Suffix}, l_Layers.Keys.OrderBy(Function(k) k))
         Dim l_Folder As String = Path.Combine(TestEnvironment.StorageDirectory, l_Suffix)
         ' Scene 2 meets the dates, cloud cover and resolution but is multispectral.
-        Assert.Equal(Sorted(k_Id1, k_Id3), New BDaliResultManager().GetResults(Path.Combine(l_Folder, l_Suffix & ".gdb"), "DALI", New List(Of Integer)).Select(Function(r) r.Id).OrderBy(Function(i) i).ToList())
+        Dim l_Results As List(Of IBDaliResult) = New BDaliResultManager().GetResults(Path.Combine(l_Folder, l_Suffix & ".gdb"), "DALI", New List(Of Integer)).OrderBy(Function(r) r.Id).ToList()
+        Assert.Equal(Sorted(k_Id1, k_Id3), l_Results.Select(Function(r) r.Id).ToList())
+        Assert.Equal({"TLS", "MAS"}, l_Results.Select(Function(r) r.ArchivingStation))
         Assert.Equal(5, CType(BActiveAOIManager.GetInstance().GetPreviousAOIGeometry(Path.Combine(l_Folder, "AOI.gdb")), ArcMapPlugin.Polygon).Points.Count)
         Assert.Equal("Executing requets", CType(l_App.StatusBar, ESRI.ArcGIS.esriSystem.StatusBar).Message)
         Assert.False(CType(l_App.StatusBar, ESRI.ArcGIS.esriSystem.StatusBar).Animating)

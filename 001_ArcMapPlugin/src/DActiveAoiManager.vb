@@ -80,6 +80,8 @@ Public Class DActiveAOIManager
                 Dim feature As IFeature = l_FeatCursor.NextFeature
                 If feature IsNot Nothing Then l_geom = feature.Shape
                 feature = l_FeatCursor.NextFeature
+                ' The cursor is released before the check, so no lock stays on the class.
+                If System.Runtime.InteropServices.Marshal.IsComObject(l_FeatCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(l_FeatCursor)
                 ' More than one feature breaks the single-AOI rule and is raised as a BException
                 ' with a localized message.
                 If Not feature Is Nothing Then
@@ -192,9 +194,10 @@ Public Class DActiveAOIManager
 
             If Not l_FeatCursor Is Nothing Then
                 ' Only the first feature is read; unlike GetGeometry, extra features are not
-                ' checked.
+                ' checked. An empty class gives no geometry.
                 Dim feature As IFeature = l_FeatCursor.NextFeature
-                l_geom = feature.Shape
+                If feature IsNot Nothing Then l_geom = feature.Shape
+                If System.Runtime.InteropServices.Marshal.IsComObject(l_FeatCursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(l_FeatCursor)
             End If
         End If
 

@@ -97,6 +97,12 @@ Public Class DDaliResultManager
         m_FeatureClass.AddField(fEdit)
 
         fEdit = New ESRI.ArcGIS.Geodatabase.Field
+        fEdit.Name = "ArchivingStation"
+        fEdit.Type = ESRI.ArcGIS.Geodatabase.esriFieldType.esriFieldTypeString
+        fEdit.Length = 10
+        m_FeatureClass.AddField(fEdit)
+
+        fEdit = New ESRI.ArcGIS.Geodatabase.Field
         fEdit.Name = "CloudCoverPercentage"
         fEdit.Type = ESRI.ArcGIS.Geodatabase.esriFieldType.esriFieldTypeDouble
         m_FeatureClass.AddField(fEdit)
@@ -566,6 +572,7 @@ Public Class DDaliResultManager
                 f = cursor.NextFeature
             Loop
             f = Nothing
+            If System.Runtime.InteropServices.Marshal.IsComObject(cursor) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(cursor)
         End If
         cursor = Nothing
         Qfilt = Nothing

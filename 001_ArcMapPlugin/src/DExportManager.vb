@@ -61,13 +61,15 @@ Public Class DExportManager
 #Region "Abstractions implementation"
     ''' <summary>
     ''' initWorkingDirPath must run first, because it sets m_workingDirPath and m_indexResult.
-    ''' CopyResources, the image copies and the file names all depend on these two values. Format
-    ''' names are compared by exact case here, so only "KMZ" is zipped.
+    ''' CopyResources, the image copies and the file names all depend on these two values. The
+    ''' format name is taken in upper case, with "HTM" as "HTML", so "kmz" is zipped too.
     ''' </summary>
     Public Function ExportScenesAs(ByRef ExportScenes As IBExportScenes, _
                                    ByVal ExportFormat As String, _
                                    ByVal OutputDir As String) As String Implements IDExportManager.ExportScenesAs
 
+        ExportFormat = ExportFormat.ToUpper
+        If ExportFormat = "HTM" Then ExportFormat = "HTML"
         initWorkingDirPath(ExportScenes, ExportFormat, OutputDir)
 
         CopyResources(ExportScenes, ExportFormat, OutputDir)
@@ -240,7 +242,7 @@ Public Class DExportManager
         ' keeps the quicklook URL.
         oSceneParams.Add(GetKey(k_SceneImgPath), ExportCriterias.SceneQuicklook.ImgPath)
 
-        Dim timeFormat As String = "hh:mm:ss"
+        Dim timeFormat As String = "HH:mm:ss"
 
         oSceneParams.Add(GetKey(k_SceneCentreLatitude), ExportCriterias.SceneCentrePoint.LatitudeToString)
         oSceneParams.Add(GetKey(k_SceneCentrelongitude), ExportCriterias.SceneCentrePoint.LongitudeToString)

@@ -99,7 +99,7 @@ Public Class UAOCmdEBusinessExport
     End Property
     Public ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
         Get
-            BLanguageManager.GetInstance.GetValue("UAOCmdEBusinessExport.Caption")
+            m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdEBusinessExport.Caption")
             Return m_Caption
         End Get
     End Property

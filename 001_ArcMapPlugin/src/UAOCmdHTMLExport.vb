@@ -288,6 +288,8 @@ Public Class UAOCmdHTMLExport
 
 
                     Catch ex As Exception
+                        ' A scene that failed half-way is left out of the report.
+                        l_Exporter.getScenesCriterias().Remove(l_sceneCriteria)
                         Dim l_ExceptionForm As New ExceptionForm
                         l_ExceptionForm.SetException(ex)
                         l_ExceptionForm.ShowDialog()
