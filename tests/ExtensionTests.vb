@@ -53,6 +53,10 @@ Public Class ExtensionTests
         Try
             Call New UAOExtension().Startup(New MxApplication())
             Assert.Equal("Recherche d'images", CType(GetType(UAOExtension).Assembly.CreateInstance("ArcMapPlugin.UAOToolBar"), BaseCommandBar).Caption)
+            ' A language manager made once the settings are loaded serves their language and leaves it saved.
+            Dim l_Manager As IBLanguageManager = Activator.CreateInstance(GetType(BLanguageManager), True)
+            Assert.Equal("Recherche d'images", l_Manager.GetValue("UAOToolBar.Caption"))
+            Assert.Contains("<Language>FR</Language>", File.ReadAllText(TestEnvironment.SettingsFile))
         Finally
             BLanguageManager.GetInstance().SetLanguage("EN")
         End Try

@@ -5,6 +5,12 @@ Imports Xunit
 
 Public Class RegasmInstallerTests
 
+    ''' <summary>A program still running at the time limit gives no exit code.</summary>
+    <Fact>
+    Public Sub ExecuteCommandStopsWaitingAtTheTimeLimit()
+        Assert.Equal(-1, RegasmInstaller.ExecuteCommand("/bin/sh", "-c ""sleep 2""", 100))
+    End Sub
+
     <Fact>
     Public Sub InstallUnregistersThenRegistersAndUninstallUnregisters()
         ' The ESRIRegAsm.exe stand-in goes where the installer looks for it on this system.

@@ -172,6 +172,39 @@ Public Class SettingsTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TheUseOfTheCCOCatalogueIsSaved()
+        KeepingSettings(
+            Sub()
+                BSettings.GetInstance().UseCCO = False
+                BSettings.GetInstance().Save()
+                BSettings.GetInstance().Load()
+                Assert.False(BSettings.GetInstance().UseCCO)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A user without a settings file of his own, and default settings that fail their check (no
+    ''' app-info URL): the settings load, and the default settings file stays.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultSettingsThatFailTheirCheckStay()
+        KeepingSettings(
+            Sub()
+                Dim l_Default As String = Path.Combine(TestEnvironment.PluginFolder, "Ressources", "settings.xml")
+                Dim l_Text As String = File.ReadAllText(l_Default)
+                Dim l_Failing As String = Text.RegularExpressions.Regex.Replace(l_Text, "<AppInfos Url=""[^""]*""", "<AppInfos Url=""""")
+                File.WriteAllText(l_Default, l_Failing)
+                File.Delete(TestEnvironment.SettingsFile)
+                Try
+                    Call New DSettings().Load()
+                    Assert.Equal(l_Failing, File.ReadAllText(l_Default))
+                Finally
+                    File.WriteAllText(l_Default, l_Text)
+                End Try
+            End Sub)
+    End Sub
+
     ''' <summary>A port out of range is refused by its box; a check against a stopped server shows the error.</summary>
     <Fact>
     Public Sub ConnectionSettingsRefuseABadPortAndReportAStoppedServer()

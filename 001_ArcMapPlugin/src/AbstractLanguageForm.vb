@@ -35,6 +35,10 @@ Partial Public Class AbstractLanguageForm
     Private Sub ListenEvtBus()
         AddHandler MessageBus(Of LanguageChangeEvent).Instance().MessageRecieved, AddressOf OnNewBusEvent
     End Sub
+
+    Private Sub AbstractLanguageForm_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler MessageBus(Of LanguageChangeEvent).Instance().MessageRecieved, AddressOf OnNewBusEvent
+    End Sub
 #End Region
 
     Protected m_hasBeenLoaded As Boolean = False

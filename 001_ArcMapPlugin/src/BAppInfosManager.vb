@@ -119,9 +119,10 @@ Public Class BAppInfosManager
         Dim i As Integer = 0
         Dim retour As Integer = 0
 
-        While i < v1d.Length AndAlso i < v2d.Length
-            Dim v1di As Integer = v1d(i)
-            Dim v2di As Integer = v2d(i)
+        ' A missing segment counts as 0, so "1.0" equals "1.0.0" and is older than "1.0.1".
+        While i < v1d.Length OrElse i < v2d.Length
+            Dim v1di As Integer = If(i < v1d.Length, v1d(i), "0")
+            Dim v2di As Integer = If(i < v2d.Length, v2d(i), "0")
             retour = v1di.CompareTo(v2di)
             If retour <> 0 Then
                 Exit While
@@ -193,8 +194,9 @@ Public Class BAppInfosManager
 
     Public Function InstallLanguageFile(ByRef languageUrl As String, ByRef installDirAbsolutePath As String) As Object
         Dim tempLanguageFileName = m_dAppInfos.DownloadLanguageFile(languageUrl)
-        Dim languageFileName = Path.Combine(installDirAbsolutePath, Path.GetFileName(tempLanguageFileName))
+        Dim languageFileName As String = Nothing
         If tempLanguageFileName IsNot Nothing AndAlso File.Exists(tempLanguageFileName) Then
+            languageFileName = Path.Combine(installDirAbsolutePath, Path.GetFileName(tempLanguageFileName))
             File.Delete(languageFileName)
             File.Move(tempLanguageFileName, languageFileName)
         End If

@@ -13,13 +13,13 @@ Public Class BLanguageManager
     Private dLanguageManager As IDLanguageManager
     Private dLanguageManagerDefault As IDLanguageManager
     Private Sub New()
-        ' The English table is loaded before SetLanguage runs, so GetValue has a fallback from
-        ' the first call on.
+        ' The English table is loaded first, so GetValue has a fallback from the first call on.
         dLanguageManagerDefault = New DLanguageManager(k_DefaultLanguage)
         dLanguageManagerDefault.Load()
-        ' Construction always switches to English. That writes the language setting, saves it
-        ' and sends a change event.
-        SetLanguage(k_DefaultLanguage)
+        ' Construction loads the table of the saved language (English when none is saved yet)
+        ' and leaves the setting as it is saved.
+        dLanguageManager = New DLanguageManager(BSettings.GetInstance.Language)
+        dLanguageManager.Load()
         m_isLoaded = True
     End Sub
     Public Shared Function GetInstance() As IBLanguageManager

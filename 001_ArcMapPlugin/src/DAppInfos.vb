@@ -113,10 +113,12 @@ Public Class DAppInfos
         Dim languageDirectoryString As String = Directory.GetParent(Me.GetType().Assembly.Location).FullName
         Dim languagesDirectory As String = languageDirectoryString + "\Ressources\languages\"
         Dim languageFileName As String = languagesDirectory + m_languageFilePattern.Replace("{0}", language)
+        ' Downloaded beside it first, so that a failed download leaves the installed file as it is.
+        client.DownloadFile(BAppInfosManager.GetInstance().getNewestAppInfos().getLanguageUrl(language), languageFileName + ".download")
         If File.Exists(languageFileName) Then
             File.Delete(languageFileName)
         End If
-        client.DownloadFile(BAppInfosManager.GetInstance().getNewestAppInfos().getLanguageUrl(language), languageFileName)
+        File.Move(languageFileName + ".download", languageFileName)
     End Sub
 
     Public Function DownloadNewPluginVersion() As String Implements IDAppInfos.DownloadNewPluginVersion

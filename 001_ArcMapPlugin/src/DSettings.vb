@@ -602,6 +602,7 @@ Public Class DSettings : Implements IDSettings
 		m_XMLContentManager.SetNodeAttributeValue(k_ServerADMCatalogNode, k_ServerUseItAttribute, CStr(BSettings.GetInstance().UseCountryCoverage), 0)
 
 
+		m_XMLContentManager.SetNodeAttributeValue(k_ServerCCOCatalogNode, k_ServerUseItAttribute, CStr(BSettings.GetInstance().UseCCO), 0)
 		m_XMLContentManager.SetNodeAttributeValue(k_ServerCCOCatalogNode, k_CCOUserNameAttribute, BSettings.GetInstance().CCOParameters.LoginUser, 0)
 		If Not BSettings.GetInstance().CCOParameters.LoginPassword Is Nothing Then
 			m_XMLContentManager.SetNodeAttributeValue(k_ServerCCOCatalogNode, k_CCOPasswordAttribute, Convert.ToBase64String(New System.Text.UTF8Encoding().GetBytes(BSettings.GetInstance().CCOParameters.LoginPassword)), 0)
@@ -737,6 +738,10 @@ Public Class DSettings : Implements IDSettings
 			RaiseException = True
 		End Try
 
+		If (RaiseException) Then
+			Throw New BException("Default settings not loaded : " & getSettingFilePath(True))
+		End If
+
 		SFile = getSettingFilePath()
 		Reload = False
 
@@ -753,7 +758,7 @@ Public Class DSettings : Implements IDSettings
 			Reload = True
 		End Try
 
-		If (Reload) Then
+		If (Reload AndAlso UserSettingsExists()) Then
 			'-------------------------------------------------------------------------------------
 			'Patch for adherent to the first version of ON desktop
 			System.IO.File.Delete(getSettingFilePath())

@@ -28,7 +28,9 @@ Public Class FileUtils
             While line IsNot Nothing
 
                 line = sr.ReadLine()
-                FileData += line + vbNewLine
+                If line IsNot Nothing Then
+                    FileData += line + vbNewLine
+                End If
 
             End While
 

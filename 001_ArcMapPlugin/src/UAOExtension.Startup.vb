@@ -13,7 +13,7 @@ Partial Public Class UAOExtension
         m_Application = CType(p_InitializationData, IApplication)
 
         BSettings.GetInstance().Load()
-        ' Read before the language manager may first be created: its construction saves English.
+        ' The language manager may first be created while the settings load, before their language is read.
         Dim l_Language As String = BSettings.GetInstance().Language
         BLanguageManager.GetInstance().SetLanguage(l_Language)
         BAppInfosManager.GetInstance().Load()

@@ -134,15 +134,15 @@ Public Class XMLContentManager
         Dim l_nodeList As XmlNodeList
         Dim l_Node As XmlNode
 
-        ' The child check at the next step searches the whole document, not only this parent. If
-        ' the tag exists anywhere, nothing is added.
+        ' The child check at the next step searches this parent only: a tag of the same name
+        ' under another parent does not count.
         l_nodeList = m_Dom.GetElementsByTagName(p_ParentTagName)
         If (l_nodeList.Count > p_index) Then
             Dim l_ParentNode = l_nodeList.Item(p_index)
             If (Not l_ParentNode Is Nothing) Then
                 'Chek if the TagName subnode exists
                 Dim l_ChildList As XmlNodeList
-                l_ChildList = m_Dom.GetElementsByTagName(p_TagName)
+                l_ChildList = CType(l_ParentNode, XmlElement).GetElementsByTagName(p_TagName)
                 If l_ChildList.Count = 0 Then
                     'Create the node
                     l_Node = l_ParentNode.AppendChild(m_Dom.CreateElement(p_TagName))

@@ -88,12 +88,12 @@ Imports System.Configuration.Install
 
     ''' <summary>
     ''' Command1 is the executable, Command2 its argument string, Timeout in milliseconds; returns
-    ''' the process exit code.
+    ''' the process exit code, or -1 when the process is still running after Timeout.
     ''' </summary>
     Public Shared Function ExecuteCommand(ByVal Command1 As String, _
                                               ByVal Command2 As String, _
                                               ByVal Timeout As Integer) As Integer
-        Dim ExitCode As Integer
+        Dim ExitCode As Integer = -1
         Dim oProcess As Process
 
         Dim oProcessStartInfo As New ProcessStartInfo(Command1.Trim(Chr(34)).Replace("\", Path.DirectorySeparatorChar), Command2)
@@ -105,8 +105,9 @@ Imports System.Configuration.Install
 
         ' Waits at most Timeout milliseconds; with 20000 each registration step is given up to 20
         ' seconds.
-        oProcess.WaitForExit(Timeout)
-        ExitCode = oProcess.ExitCode
+        If oProcess.WaitForExit(Timeout) Then
+            ExitCode = oProcess.ExitCode
+        End If
         oProcess.Close()
 
         Return ExitCode
