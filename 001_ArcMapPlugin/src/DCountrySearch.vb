@@ -74,6 +74,7 @@ Public Class DCountrySearch
 
         Dim reader As System.IO.TextReader = System.IO.File.OpenText(GetCountryReferenceFilePath())
         Dim text As String = reader.ReadToEnd()
+        reader.Close()
 
         ' This parse is outside the Try, so malformed JSON reaches the caller.
         Dim ob = Jayrock.Json.Conversion.JsonConvert.Import(text)

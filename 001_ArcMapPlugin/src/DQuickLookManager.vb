@@ -72,9 +72,9 @@ Public Class DQuickLookManager
                 Return Nothing
             End If
             ' FileMode.Create overwrites an earlier image that has the same id.
-            Dim fileStrm As System.IO.Stream = New System.IO.FileStream(fileString, IO.FileMode.Create)
-            urlContent.WriteTo(fileStrm)
-            fileStrm.Close()
+            Using fileStrm As System.IO.Stream = New System.IO.FileStream(fileString, IO.FileMode.Create)
+                urlContent.WriteTo(fileStrm)
+            End Using
             Return fileString
         Catch ex As Exception
             Return Nothing

@@ -71,7 +71,7 @@ Public Class UAOCmdAbout
         ' Tooltip, message and caption all use the same language key.
         m_Tooltip = BLanguageManager.GetInstance.GetValue("UAOCmdAbout.Caption") 'localizable text
         m_Category = "ArcMapPlugin" 'localizable text
-        m_Name = "Name" 'unique id, non-localizable (e.g. "MyCategory_MyCommand")
+        m_Name = "UAOCmdAbout" 'unique id, non-localizable (e.g. "MyCategory_MyCommand")
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdAbout.Caption")   'localizable text
 
         Dim asmBase As String = System.IO.Directory.GetParent(Me.GetType.Assembly.Location).FullName
@@ -183,8 +183,8 @@ Public Class UAOCmdAbout
         m_Checked = vNewCheVal
     End Sub
     Protected Sub CheckMenu(ByVal p_Check As Boolean) 
-        ' This only sets the check; passing False leaves it as it is.
-        If p_Check And Not m_Checked Then
+        ' Sets the check to p_Check; nothing changes when it is already so.
+        If p_Check <> m_Checked Then
             Call ToggleCheck()
         End If
     End Sub

@@ -159,6 +159,7 @@ Public Class UAOCmdConnectionSettings
         If res = DialogResult.OK Then
             oForm.saveFormParameters()
         End If
+        oForm.Dispose()
 
     End Sub
     ''' <summary>
@@ -191,8 +192,8 @@ Public Class UAOCmdConnectionSettings
         m_Checked = vNewCheVal
     End Sub
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        ' This only turns the check on; passing False never clears it.
-        If p_Check And Not m_Checked Then
+        ' Sets the check to p_Check; nothing changes when it is already so.
+        If p_Check <> m_Checked Then
             Call ToggleCheck()
         End If
     End Sub

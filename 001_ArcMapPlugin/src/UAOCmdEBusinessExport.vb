@@ -94,9 +94,20 @@ Public Class UAOCmdEBusinessExport
 #Region "Implementation Of ICommand"
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            Return m_hBitmap.GetHbitmap.ToInt32()
+            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap
+            Return m_hBitmapHandle.ToInt32()
         End Get
     End Property
+    ''' <summary>
+    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
+    ''' deleted with the command.
+    ''' </summary>
+    Private m_hBitmapHandle As IntPtr
+    Protected Overrides Sub Finalize()
+        ' DeleteObject is in the Windows gdi32 library only.
+        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
+        MyBase.Finalize()
+    End Sub
     Public ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
         Get
             BLanguageManager.GetInstance.GetValue("UAOCmdEBusinessExport.Caption")
@@ -298,8 +309,8 @@ Public Class UAOCmdEBusinessExport
     End Sub
 
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        ' This can only check the command. It never unchecks it.
-        If p_Check And Not m_Checked Then
+        ' Sets the check to p_Check; nothing changes when it is already so.
+        If p_Check <> m_Checked Then
             ToggleCheck()
         End If
     End Sub

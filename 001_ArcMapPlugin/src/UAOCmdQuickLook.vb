@@ -85,9 +85,20 @@ Public Class UAOCmdQuickLook
 
 Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
     Get
-        Return m_hBitmap.GetHbitmap().ToInt32()
+        If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
+        Return m_hBitmapHandle.ToInt32()
     End Get
 End Property
+''' <summary>
+''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
+''' deleted with the command.
+''' </summary>
+Private m_hBitmapHandle As IntPtr
+Protected Overrides Sub Finalize()
+    ' DeleteObject is in the Windows gdi32 library only.
+    If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
+    MyBase.Finalize()
+End Sub
 
 Public ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
     Get
@@ -208,7 +219,7 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
 
                 For Each result2 As IBDaliResult In results
 
-                    ' A failure for one result skips to the next without any message.
+                    ' A failure for one result shows the exception dialog and moves on to the next.
                     Try
                         Dim imgFilename As String  'Retour du web service sur le nom du fichier
                         Dim namingConvention As String 'Shift document path value
@@ -249,7 +260,7 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                             'Gérer l'ouverture multiple du rasterLayer lors du géoloc
                             pRasterLayer = UAOMapServices.GeolocateRaster(m_pApplication.Document, rasterFilePath, result2.Quadrangle, False)
 
-                            pRasterLayer.Name = result2.Id
+                            If Not pRasterLayer Is Nothing Then pRasterLayer.Name = result2.Id
 
                             'Insérer ql's des résultats à la position insertionne de la géoloc
                             rasterLayerName = UAOMapServices.FindContainingLayerName(m_pApplication.Document, Nothing, ResultName)
@@ -264,7 +275,9 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                         End If 'if file exist at index folder
 
                     Catch ex As Exception
-
+                        Dim l_ExceptionForm As New ExceptionForm
+                        l_ExceptionForm.SetException(ex)
+                        l_ExceptionForm.ShowDialog()
                     End Try
                 Next 'in result iteration
             End If
@@ -282,6 +295,7 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
         End Try
 
     End If
+    frmQLDownload.Dispose()
 
 End Sub
 
@@ -313,7 +327,7 @@ Protected Sub ToggleCheck()
 End Sub
 
 Protected Sub CheckMenu(ByVal p_Check As Boolean)
-    If (p_Check And Not m_Checked) Then
+    If (p_Check <> m_Checked) Then
         ToggleCheck()
     End If
 End Sub

@@ -71,7 +71,7 @@ Public Class UAOCmdSearchPreferences
         Me.m_Message = BLanguageManager.GetInstance().GetValue("UAOCmdSearchPreferences.Caption")
         Me.m_Tooltip = BLanguageManager.GetInstance().GetValue("UAOCmdSearchPreferences.Caption")
         m_Category = "ArcMapPlugin"
-        m_Name = "Name"
+        m_Name = "UAOCmdSearchPreferences"
         m_Caption = BLanguageManager.GetInstance().GetValue("UAOCmdSearchPreferences.Caption")
 
         Dim IconsDirectoryPath As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName
@@ -86,9 +86,20 @@ Public Class UAOCmdSearchPreferences
 
     ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            Return m_hBitmap.GetHbitmap().ToInt32()
+            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
+            Return m_hBitmapHandle.ToInt32()
         End Get
     End Property
+    ''' <summary>
+    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
+    ''' deleted with the command.
+    ''' </summary>
+    Private m_hBitmapHandle As IntPtr
+    Protected Overrides Sub Finalize()
+        ' DeleteObject is in the Windows gdi32 library only.
+        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
+        MyBase.Finalize()
+    End Sub
 
     ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
         Get
@@ -196,7 +207,7 @@ Public Class UAOCmdSearchPreferences
     End Sub
 
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        If (p_Check And Not m_Checked) Then
+        If (p_Check <> m_Checked) Then
             ToggleCheck()
         End If
     End Sub

@@ -38,8 +38,8 @@ Public Class UAOCmdZoomToAOI
     Protected m_Tooltip As String
     Protected m_Message As String
     ''' <summary>
-    ''' This is the image that Bitmap hands to ArcMap. It starts as the loaded icon and is swapped
-    ''' by ToggleCheck.
+    ''' This is the image that Bitmap hands to ArcMap, made into a handle at its first read. It
+    ''' starts as the loaded icon and is swapped by ToggleCheck.
     ''' </summary>
     Protected m_hBitmap As Bitmap
     Protected m_bitmap As Bitmap
@@ -117,12 +117,23 @@ Public Class UAOCmdZoomToAOI
     ''' <remarks></remarks>
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            ' Every call creates a new GDI bitmap handle from m_hBitmap. The handle is narrowed to
-            ' Int32 because ICommand.Bitmap is declared as Integer.
-            Return (m_hBitmap.GetHbitmap().ToInt32)
+            ' The first call makes a GDI bitmap handle from m_hBitmap, handed again on later calls.
+            ' The handle is narrowed to Int32 because ICommand.Bitmap is declared as Integer.
+            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
+            Return m_hBitmapHandle.ToInt32
 
         End Get
     End Property
+    ''' <summary>
+    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
+    ''' deleted with the command.
+    ''' </summary>
+    Private m_hBitmapHandle As IntPtr
+    Protected Overrides Sub Finalize()
+        ' DeleteObject is in the Windows gdi32 library only.
+        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
+        MyBase.Finalize()
+    End Sub
     ''' <summary>
     ''' Obtention du titre du bouton
     ''' </summary>
@@ -271,9 +282,8 @@ Public Class UAOCmdZoomToAOI
     ''' <param name="p_Check">True-> coche; False-> décoche</param>
     ''' <remarks>Propre à AldeLor (Type=Button ou CheckButtonBar),  On peut utiliser une boucle ou un select case pour cocher les autres boutons</remarks>
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        ' This only ever checks. With p_Check False, or when already checked, nothing changes, so
-        ' it never unchecks.
-        If p_Check And Not m_Checked Then
+        ' Sets the check to p_Check; nothing changes when it is already so.
+        If p_Check <> m_Checked Then
             ToggleCheck()
         End If
     End Sub

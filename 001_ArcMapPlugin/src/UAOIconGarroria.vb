@@ -106,11 +106,22 @@ Public Class UAOIconGarroria
     ''' <remarks></remarks>
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            ' Every call creates a new GDI bitmap handle from m_hBitmap, narrowed to Int32 to fit
-            ' ICommand.Bitmap.
-            Return (m_hBitmap.GetHbitmap().ToInt32) 'retourne un handle vers la resource
+            ' The first call makes a GDI bitmap handle from m_hBitmap, handed again on later calls,
+            ' narrowed to Int32 to fit ICommand.Bitmap.
+            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
+            Return m_hBitmapHandle.ToInt32 'retourne un handle vers la resource
         End Get
     End Property
+    ''' <summary>
+    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
+    ''' deleted with the command.
+    ''' </summary>
+    Private m_hBitmapHandle As IntPtr
+    Protected Overrides Sub Finalize()
+        ' DeleteObject is in the Windows gdi32 library only.
+        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
+        MyBase.Finalize()
+    End Sub
     ''' <summary>
     ''' Obtention du titre du bouton
     ''' </summary>
@@ -244,8 +255,8 @@ Public Class UAOIconGarroria
     ''' <param name="p_Check">True-> coche; False-> décoche</param>
     ''' <remarks>Propre à AldeLor (Type=Button ou CheckButtonBar),  On peut utiliser une boucle ou un select case pour cocher les autres boutons</remarks>
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        ' This only ever checks. With p_Check False, or when already checked, nothing changes.
-        If p_Check And Not m_Checked Then
+        ' Sets the check to p_Check; nothing changes when it is already so.
+        If p_Check <> m_Checked Then
             ToggleCheck()
         End If
     End Sub
