@@ -67,10 +67,9 @@ Imports System.Runtime.InteropServices
             End If
 
         Catch myException As Exception
-            ' Errors are shown in a message box and rethrown, so that setup fails when COM
-            ' registration failed.
+            ' Errors are only shown in a message box and not rethrown, so setup goes on even if
+            ' COM registration failed.
             MsgBox(myException.Message, MsgBoxStyle.Exclamation, "Error during installation")
-            Throw
         End Try
     End Sub
 

@@ -103,8 +103,8 @@ Public Class UAOCmdDrawRectAOI
         RubberRect = New RubberRectangularPolygonClass
         geom = RubberRect.TrackNew(ScreenDisp, ScreenSymbol)
         ' The map's spatial reference is attached so the converted polygon carries the map's
-        ' coordinate system.
-        geom.SpatialReference = m_Map.SpatialReference
+        ' coordinate system. A cancelled drawing gives Nothing, and so no AOI.
+        If geom IsNot Nothing Then geom.SpatialReference = m_Map.SpatialReference
         ' The result of ConvertPolygon is returned as it is.
         createdGeometricFigure = ArcGISWrapper.ConvertPolygon(geom)
 

@@ -64,7 +64,7 @@ Public Class UAOCmdHelp
 
 
         m_Category = "ArcMapPlugin"    'localizable text
-        m_Name = "Name"   'unique id, non-localizable (e.g. "MyCategory_ArcMapCommand")
+        m_Name = "UAOCmdHelp"   'unique id, non-localizable (e.g. "MyCategory_ArcMapCommand")
         'Some strings can/should be localized for string table
         m_Caption = BLanguageManager.GetInstance.GetValue("UAOCmdHelp.Caption")  'localizable text 
 
@@ -180,10 +180,10 @@ Public Class UAOCmdHelp
     End Sub
 
     ''' <summary>
-    ''' Only ever checks. A False argument, or a state that is already checked, changes nothing.
+    ''' Sets the check to p_Check; nothing changes when it is already so.
     ''' </summary>
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        If (p_Check And Not m_Checked) Then
+        If (p_Check <> m_Checked) Then
             ToggleCheck()
         End If
     End Sub

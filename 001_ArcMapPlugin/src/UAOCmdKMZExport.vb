@@ -89,20 +89,9 @@ Public Class UAOCmdKMZExport
 
 	Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
 		Get
-			If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
-			Return m_hBitmapHandle.ToInt32()
+			Return m_hBitmap.GetHbitmap().ToInt32()
 		End Get
 	End Property
-	''' <summary>
-	''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
-	''' deleted with the command.
-	''' </summary>
-	Private m_hBitmapHandle As IntPtr
-	Protected Overrides Sub Finalize()
-		' DeleteObject is in the Windows gdi32 library only.
-		If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
-		MyBase.Finalize()
-	End Sub
 
   Public ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
     Get
@@ -246,9 +235,10 @@ Public Class UAOCmdKMZExport
           ' Each result is handled on its own. A failure shows the exception dialog and the loop
           ' moves on to the next result.
           For Each result2 As IBDaliResult In results
+            Dim aScene As IBExportSceneCriteria = Nothing
             Try
               'Créer un scene
-              Dim aScene As IBExportSceneCriteria = New BExportSceneCriteria
+              aScene = New BExportSceneCriteria
 
               Dim imgPath2 As String = Path.Combine(imageDirPath, result2.Id & Right(result2.Shift, 1) & ".jpg")
               If (Not (System.IO.File.Exists(imgPath2))) Then
@@ -274,7 +264,7 @@ Public Class UAOCmdKMZExport
               aScene.SceneShiftAlongTrack = Right(result2.Shift, 1)
 
               ' aScene holds a reference, so the fields assigned after Add still reach the export.
-              ' An exception after this line leaves a partly filled scene in the list.
+              ' A scene that fails after this line is taken out of the list again.
               aScenes.getScenesCriterias().Add(aScene)
 
               aScene.SceneMode = result2.ProductType
@@ -305,6 +295,7 @@ Public Class UAOCmdKMZExport
               aScene.SceneCoordinates = result2.Quadrangle
 
             Catch ex As Exception
+              aScenes.getScenesCriterias().Remove(aScene)
               Dim myExcpt As New ExceptionForm
               myExcpt.SetException(ex)
               myExcpt.ShowDialog()

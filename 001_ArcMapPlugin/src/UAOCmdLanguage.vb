@@ -73,7 +73,7 @@ Public Class UAOCmdLanguage
     m_Message = BLanguageManager.GetInstance().GetValue("UAOCmdLanguage.Caption")  ' description visible in status bar
     m_Tooltip = BLanguageManager.GetInstance().GetValue("UAOCmdLanguage.Caption")
     m_Category = "ArcMapPlugin"
-    m_Name = "Name"
+    m_Name = "UAOCmdLanguage"
     m_Caption = BLanguageManager.GetInstance().GetValue("UAOCmdLanguage.Caption")
 
     Dim ImagePath As String = System.IO.Directory.GetParent(Me.GetType().Assembly.Location).FullName    ' get the dll path
@@ -206,7 +206,7 @@ Public Class UAOCmdLanguage
   End Sub
 
   Protected Sub CheckMenu(ByVal p_Check As Boolean)
-    If (p_Check And Not m_Checked) Then
+    If (p_Check <> m_Checked) Then
       ToggleCheck()
     End If
   End Sub

@@ -73,26 +73,15 @@ Public Class UAOCmdSample
 #Region "ICommand Members"
 
     ''' <summary>
-    ''' Makes the GDI handle at the first call and hands the same one after, and m_hBitmap must be
-    ''' set before the host asks for it.
+    ''' Creates a new GDI handle on every call, and m_hBitmap must be set before the host asks for
+    ''' it.
     ''' </summary>
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
             ' Return a handle to our Bitmap.
-            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap
-            Return m_hBitmapHandle.ToInt32
+            Return m_hBitmap.GetHbitmap.ToInt32
         End Get
     End Property
-    ''' <summary>
-    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
-    ''' deleted with the command.
-    ''' </summary>
-    Private m_hBitmapHandle As IntPtr
-    Protected Overrides Sub Finalize()
-        ' DeleteObject is in the Windows gdi32 library only.
-        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
-        MyBase.Finalize()
-    End Sub
 
     Public ReadOnly Property Caption() As String Implements ESRI.ArcGIS.SystemUI.ICommand.Caption
         Get

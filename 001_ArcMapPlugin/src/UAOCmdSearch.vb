@@ -517,10 +517,10 @@ Public Class UAOCmdSearch
     End Sub
 
     ''' <summary>
-    ''' Can only turn the check on; passing False never unchecks.
+    ''' Sets the check to p_Check; nothing changes when it is already so.
     ''' </summary>
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
-        If (p_Check And Not m_Checked) Then
+        If (p_Check <> m_Checked) Then
             ToggleCheck()
         End If
     End Sub

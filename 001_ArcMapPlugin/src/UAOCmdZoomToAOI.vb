@@ -38,8 +38,8 @@ Public Class UAOCmdZoomToAOI
     Protected m_Tooltip As String
     Protected m_Message As String
     ''' <summary>
-    ''' This is the image that Bitmap hands to ArcMap, made into a handle at its first read. It
-    ''' starts as the loaded icon and is swapped by ToggleCheck.
+    ''' This is the image that Bitmap hands to ArcMap. It starts as the loaded icon and is swapped
+    ''' by ToggleCheck.
     ''' </summary>
     Protected m_hBitmap As Bitmap
     Protected m_bitmap As Bitmap
@@ -117,23 +117,12 @@ Public Class UAOCmdZoomToAOI
     ''' <remarks></remarks>
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            ' The first call makes a GDI bitmap handle from m_hBitmap, handed again on later calls.
-            ' The handle is narrowed to Int32 because ICommand.Bitmap is declared as Integer.
-            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
-            Return m_hBitmapHandle.ToInt32
+            ' Every call creates a new GDI bitmap handle from m_hBitmap. The handle is narrowed to
+            ' Int32 because ICommand.Bitmap is declared as Integer.
+            Return (m_hBitmap.GetHbitmap().ToInt32)
 
         End Get
     End Property
-    ''' <summary>
-    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
-    ''' deleted with the command.
-    ''' </summary>
-    Private m_hBitmapHandle As IntPtr
-    Protected Overrides Sub Finalize()
-        ' DeleteObject is in the Windows gdi32 library only.
-        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
-        MyBase.Finalize()
-    End Sub
     ''' <summary>
     ''' Obtention du titre du bouton
     ''' </summary>

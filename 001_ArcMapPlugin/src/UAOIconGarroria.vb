@@ -106,22 +106,11 @@ Public Class UAOIconGarroria
     ''' <remarks></remarks>
     Public ReadOnly Property Bitmap() As Integer Implements ESRI.ArcGIS.SystemUI.ICommand.Bitmap
         Get
-            ' The first call makes a GDI bitmap handle from m_hBitmap, handed again on later calls,
-            ' narrowed to Int32 to fit ICommand.Bitmap.
-            If m_hBitmapHandle = IntPtr.Zero Then m_hBitmapHandle = m_hBitmap.GetHbitmap()
-            Return m_hBitmapHandle.ToInt32 'retourne un handle vers la resource
+            ' Every call creates a new GDI bitmap handle from m_hBitmap, narrowed to Int32 to fit
+            ' ICommand.Bitmap.
+            Return (m_hBitmap.GetHbitmap().ToInt32) 'retourne un handle vers la resource
         End Get
     End Property
-    ''' <summary>
-    ''' The GDI handle made from m_hBitmap at the first read of Bitmap, kept for ArcMap and
-    ''' deleted with the command.
-    ''' </summary>
-    Private m_hBitmapHandle As IntPtr
-    Protected Overrides Sub Finalize()
-        ' DeleteObject is in the Windows gdi32 library only.
-        If m_hBitmapHandle <> IntPtr.Zero AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then DeleteObject(m_hBitmapHandle)
-        MyBase.Finalize()
-    End Sub
     ''' <summary>
     ''' Obtention du titre du bouton
     ''' </summary>
