@@ -13,9 +13,8 @@ Partial Public Class UAOExtension
         m_Application = CType(p_InitializationData, IApplication)
 
         BSettings.GetInstance().Load()
-        ' The language manager may first be created while the settings load, before their language is read.
-        Dim l_Language As String = BSettings.GetInstance().Language
-        BLanguageManager.GetInstance().SetLanguage(l_Language)
+        ' The language manager may have been created while the settings loaded, before their language was read.
+        BLanguageManager.GetInstance().SetLanguage(BSettings.GetInstance().Language)
         BAppInfosManager.GetInstance().Load()
 
         m_mapStatusEvents = CType(m_Application, IApplicationStatusEvents_Event)
