@@ -2,8 +2,8 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
 {
 
     [global::System.Runtime.InteropServices.ComImport()]
-    [global::System.Runtime.InteropServices.TypeLibType(((short)(2)))]
-    [global::System.Runtime.InteropServices.ClassInterface(((short)(0)))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
+    [global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     [global::System.Runtime.InteropServices.Guid("7FF5459F-6F59-11D2-A07E-0000F8775BF9")]
     public class QueryPropertyPageClass : QueryPropertyPage, IQueryPropertyPage, global::ESRI.ArcGIS.Framework.IPropertyPage, IQueryPropertyPage2, IQueryPropertyPageFieldInfo, global::ESRI.ArcGIS.Framework.IComPropertyPage, global::ESRI.ArcGIS.Framework.IComPropertyPage2, global::ESRI.ArcGIS.Framework.IPropertyPageContext
     {

@@ -9,7 +9,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [Guid("813c9eec-5d9d-40c8-918c-6725a73eef10"), ComImport, TypeLibType((short) 256), InterfaceType((short) 1)]
+    [Guid("813c9eec-5d9d-40c8-918c-6725a73eef10"), ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
     public interface IQueryPropertyPage2
     {
         [DispId(0x60010000)]

@@ -9,7 +9,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [Guid("9d3d2768-7760-43f3-b200-69bb4d852180"), ComImport, TypeLibType((short) 256), InterfaceType((short) 1)]
+    [Guid("9d3d2768-7760-43f3-b200-69bb4d852180"), ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
     public interface IQueryPropertyPageFieldInfo
     {
         void SetFieldInfo([In, MarshalAs(UnmanagedType.BStr)] string fieldName, [In, MarshalAs(UnmanagedType.Interface)] IFieldInfo pFieldInfo);

@@ -8,7 +8,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [ComImport, Guid("bb16ff23-f083-4191-b921-6291ca3b512f"), TypeLibType((short) 256), InterfaceType((short) 1)]
+    [ComImport, Guid("bb16ff23-f083-4191-b921-6291ca3b512f"), TypeLibType(TypeLibTypeFlags.FOleAutomation), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
     public interface ITableCharacteristics
     {
         [ComAliasName("stdole.IFontDisp"), DispId(0x60010000)]

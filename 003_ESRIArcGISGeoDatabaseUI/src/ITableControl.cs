@@ -7,7 +7,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [Guid("38cdb63f-bfad-11d2-9f23-00c04f6bc886"), ComImport, TypeLibType((short) 256), InterfaceType((short) 1)]
+    [Guid("38cdb63f-bfad-11d2-9f23-00c04f6bc886"), ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation), InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
     public interface ITableControl
     {
         void EditChanged();

@@ -7,7 +7,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [Guid("6831ecbd-4264-4bef-82e6-a6311a0b4fa0"), ComImport, InterfaceType((short) 1), TypeLibType((short) 256)]
+    [Guid("6831ecbd-4264-4bef-82e6-a6311a0b4fa0"), ComImport, InterfaceType(ComInterfaceType.InterfaceIsIUnknown), TypeLibType(TypeLibTypeFlags.FOleAutomation)]
     public interface ITableControl2
     {
         void EditChanged();

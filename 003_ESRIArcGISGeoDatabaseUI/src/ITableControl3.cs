@@ -8,7 +8,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [ComImport, InterfaceType((short) 1), Guid("1e5471d9-7f04-4479-97ab-576a12a7cb9c"), TypeLibType((short) 256)]
+    [ComImport, InterfaceType(ComInterfaceType.InterfaceIsIUnknown), Guid("1e5471d9-7f04-4479-97ab-576a12a7cb9c"), TypeLibType(TypeLibTypeFlags.FOleAutomation)]
     public interface ITableControl3
     {
         void EditChanged();

@@ -7,7 +7,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [TypeLibType((short) 256), ComImport, InterfaceType((short) 1), Guid("071b47f3-293e-4868-bac9-986b55f4c0d8")]
+    [TypeLibType(TypeLibTypeFlags.FOleAutomation), ComImport, InterfaceType(ComInterfaceType.InterfaceIsIUnknown), Guid("071b47f3-293e-4868-bac9-986b55f4c0d8")]
     public interface ITableControlInfo
     {
         int GetCurrentRow([In] bool isOid);

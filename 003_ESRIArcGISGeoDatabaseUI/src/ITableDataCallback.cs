@@ -4,7 +4,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [InterfaceType((short) 1), Guid("df4fb24a-fd07-11d2-9f4c-00c04f6bc886"), ComImport, TypeLibType((short) 256)]
+    [InterfaceType(ComInterfaceType.InterfaceIsIUnknown), Guid("df4fb24a-fd07-11d2-9f4c-00c04f6bc886"), ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation)]
     public interface ITableDataCallback
     {
         [return: MarshalAs(UnmanagedType.Interface)]

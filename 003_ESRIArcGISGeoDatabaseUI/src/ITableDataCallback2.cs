@@ -4,7 +4,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [InterfaceType((short) 1), Guid("f3001283-847b-44f4-a14a-22cd0017d79a"), TypeLibType((short) 256), ComImport]
+    [InterfaceType(ComInterfaceType.InterfaceIsIUnknown), Guid("f3001283-847b-44f4-a14a-22cd0017d79a"), TypeLibType(TypeLibTypeFlags.FOleAutomation), ComImport]
     public interface ITableDataCallback2
     {
         [return: MarshalAs(UnmanagedType.Interface)]

@@ -4,7 +4,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [TypeLibType((short) 256), Guid("b1d2fcec-f7b9-4b77-b8fd-3425772f6ad8"), ComImport, InterfaceType((short) 1)]
+    [TypeLibType(TypeLibTypeFlags.FOleAutomation), Guid("b1d2fcec-f7b9-4b77-b8fd-3425772f6ad8"), ComImport, InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
     public interface ITableSelectionColor
     {
         [DispId(0x60010000)]

@@ -6,7 +6,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [InterfaceType((short) 1), TypeLibType((short) 256), Guid("11b27696-ac0e-11d2-a08c-0000f8775bf9"), ComImport]
+    [InterfaceType(ComInterfaceType.InterfaceIsIUnknown), TypeLibType(TypeLibTypeFlags.FOleAutomation), Guid("11b27696-ac0e-11d2-a08c-0000f8775bf9"), ComImport]
     public interface ITableView
     {
         void Show([In, ComAliasName("ESRI.ArcGIS.esriSystem.OLE_HANDLE")] int parentHWnd, [In] ref tagRECT initialExtent, [In] bool initiallyVisible);

@@ -6,7 +6,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI
     using System;
     using System.Runtime.InteropServices;
 
-    [InterfaceType((short) 1), ComImport, TypeLibType((short) 256), Guid("b68cffcb-a325-4bd0-ba35-33a51012b025")]
+    [InterfaceType(ComInterfaceType.InterfaceIsIUnknown), ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation), Guid("b68cffcb-a325-4bd0-ba35-33a51012b025")]
     public interface ITableView2
     {
         [DispId(0x60010001)]

@@ -3,7 +3,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI {
     using System.Runtime.InteropServices;
     
     
-    [TypeLibType(((short)(2)))]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("750D8191-E0B5-11D2-99BF-0000F80372B4")]
     [ClassInterface(ClassInterfaceType.None)]
     [ComImport()]
@@ -224,7 +224,7 @@ namespace ESRI.ArcGIS.GeoDatabaseUI {
     
     [Guid("281507BA-493D-4DEF-94A7-B0B5550D06FD")]
     [ClassInterface(ClassInterfaceType.None)]
-    [TypeLibType(((short)(2)))]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComImport()]
     public class HistoricalMarkerManagerClass : HistoricalMarkerManager, IHistoricalMarkerManager {
         
