@@ -56,9 +56,9 @@ Imports System.Configuration.Install
                 Thread.Sleep(5000)
                 ' Unregisters first, then registers the same assembly; both commands differ only
                 ' by /u.
-                Dim retValue As Integer = ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd1, 20000)
+                ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd1, 20000)
                 Thread.Sleep(5000)
-                Dim retValue2 As Integer = ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd2, 20000)
+                ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd2, 20000)
             End If
         Catch ex As Exception
             ' Errors are shown and not rethrown, so installation continues without rollback.
@@ -80,23 +80,23 @@ Imports System.Configuration.Install
             Dim strESRIRegAsmCmd1 As String = Chr(34) + strAssemblyFile1 + Chr(34) + " /p:Desktop /u /s"
 
             '* unregister assembly
-            Dim retValue As Integer = ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd1, 20000)
+            ExecuteCommand(strESRIRegAsm, strESRIRegAsmCmd1, 20000)
         End If
     End Sub
 
 #End Region
 
     ''' <summary>
-    ''' Command1 is the executable, Command2 its argument string, Timeout in milliseconds; returns
+    ''' Command is the executable, Arguments its argument string, Timeout in milliseconds; returns
     ''' the process exit code, or -1 when the process is still running after Timeout.
     ''' </summary>
-    Public Shared Function ExecuteCommand(ByVal Command1 As String, _
-                                              ByVal Command2 As String, _
+    Public Shared Function ExecuteCommand(ByVal Command As String, _
+                                              ByVal Arguments As String, _
                                               ByVal Timeout As Integer) As Integer
         Dim ExitCode As Integer = -1
         Dim oProcess As Process
 
-        Dim oProcessStartInfo As New ProcessStartInfo(Command1.Trim(Chr(34)).Replace("\", Path.DirectorySeparatorChar), Command2)
+        Dim oProcessStartInfo As New ProcessStartInfo(Command.Trim(Chr(34)).Replace("\", Path.DirectorySeparatorChar), Arguments)
 
         oProcessStartInfo.CreateNoWindow = True
         ' Shell execute must be off for CreateNoWindow to take effect.
