@@ -52,7 +52,7 @@ Public Class UAOMapServices
         ' transform is fitted from the pixel corners to the quadrangle corners, saved as TIFF
         ' under the "georef_" name, and the layer is built from that file. The layer is not added
         ' to the map in this method.
-        Dim project As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
+        Dim rasterLayer As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
         Dim rasterDataset As ESRI.ArcGIS.Geodatabase.IRasterDataset = Nothing
 
         Dim rasterWorkspace As ESRI.ArcGIS.Geodatabase.IRasterWorkspace2 = Nothing
@@ -85,8 +85,8 @@ Public Class UAOMapServices
                     If Not rasterDataset Is Nothing Then
                         ' Create raster layer from raster file and add it to map
 
-                        project = New RasterLayer
-                        project.CreateFromDataset(rasterDataset)
+                        rasterLayer = New RasterLayer
+                        rasterLayer.CreateFromDataset(rasterDataset)
                     End If
                 Catch ex As Exception
                 End Try
@@ -255,8 +255,8 @@ Public Class UAOMapServices
                         Dim outputRasterDataset As IRasterDataset = saveAsDataset.SaveAs("georef_" & fileInfo.Name, rasterWorkspace, "TIFF")
 
                         ' Create raster layer from raster file and add it to map
-                        project = New RasterLayerClass
-                        project.CreateFromDataset(outputRasterDataset)
+                        rasterLayer = New RasterLayerClass
+                        rasterLayer.CreateFromDataset(outputRasterDataset)
 
                     End If
                 End If
@@ -267,7 +267,7 @@ Public Class UAOMapServices
             ' result for Nothing.
             MsgBox(ex.Message)
         End Try
-        Return project
+        Return rasterLayer
     End Function
 
 
@@ -285,7 +285,7 @@ Public Class UAOMapServices
         ' differences. The cached name gets an extra ".png", and the targets are the bounding
         ' rectangle of the quadrangle rather than its corners. The result is an in-memory raster
         ' with the transform attached.
-        Dim project As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
+        Dim rasterLayer As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
         Dim rasterDataset As ESRI.ArcGIS.Geodatabase.IRasterDataset = Nothing
 
         Dim rasterWorkspace As ESRI.ArcGIS.Geodatabase.IRasterWorkspace2 = Nothing
@@ -312,8 +312,8 @@ Public Class UAOMapServices
                     If Not rasterDataset Is Nothing Then
                         ' Create raster layer from raster file and add it to map
 
-                        project = New RasterLayerClass
-                        project.CreateFromDataset(rasterDataset)
+                        rasterLayer = New RasterLayerClass
+                        rasterLayer.CreateFromDataset(rasterDataset)
                     End If
                 Catch ex As Exception
                 End Try
@@ -516,10 +516,10 @@ Public Class UAOMapServices
                         End If
 
                         ' Create raster layer from geolocated raster
-                        project = New RasterLayerClass
+                        rasterLayer = New RasterLayerClass
                         ' The layer is built on the in-memory raster; the transform is not saved
                         ' with the source file.
-                        project.CreateFromRaster(raster)
+                        rasterLayer.CreateFromRaster(raster)
 
                     End If
                 End If
@@ -528,7 +528,7 @@ Public Class UAOMapServices
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        Return project
+        Return rasterLayer
     End Function
 
     ''' <summary>
@@ -544,7 +544,7 @@ Public Class UAOMapServices
         ' This uses the same lookup and rectangle targets as GeolocateRasterV10_1. The warp is
         ' applied with RasterGeometryProc to a default raster of the dataset instead of through a
         ' PolynomialXform.
-        Dim project As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
+        Dim rasterLayer As ESRI.ArcGIS.Carto.IRasterLayer = Nothing
         Dim rasterDataset As ESRI.ArcGIS.Geodatabase.IRasterDataset = Nothing
 
         Dim rasterWorkspace As ESRI.ArcGIS.Geodatabase.IRasterWorkspace2 = Nothing
@@ -569,8 +569,8 @@ Public Class UAOMapServices
                     If Not rasterDataset Is Nothing Then
                         ' Create raster layer from raster file and add it to map
 
-                        project = New RasterLayerClass
-                        project.CreateFromDataset(rasterDataset)
+                        rasterLayer = New RasterLayerClass
+                        rasterLayer.CreateFromDataset(rasterDataset)
                     End If
                 Catch ex As Exception
                 End Try
@@ -738,8 +738,8 @@ Public Class UAOMapServices
                         rasterGeometryProc.Register(defaultGeometry)
 
                         ' Create raster layer from geolocated raster
-                        project = New RasterLayerClass
-                        project.CreateFromRaster(defaultGeometry)
+                        rasterLayer = New RasterLayerClass
+                        rasterLayer.CreateFromRaster(defaultGeometry)
 
                     End If
                 End If
@@ -748,7 +748,7 @@ Public Class UAOMapServices
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        Return project
+        Return rasterLayer
     End Function
     ''' <summary>
     ''' Return the GroupLayer <paramref name="p_Name"/> in <paramref name="p_MxDocument"/>.
