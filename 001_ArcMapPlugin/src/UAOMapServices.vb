@@ -729,17 +729,17 @@ Public Class UAOMapServices
 
                         Dim rasterGeometryProc As IRasterGeometryProc = New RasterGeometryProc
 
-                        Dim defaultGeometry As IRaster = rasterDataset.CreateDefaultRaster()
+                        Dim defaultRaster As IRaster = rasterDataset.CreateDefaultRaster()
 
                         ' Transforms with a first order polynomial (affine) transformation
-                        rasterGeometryProc.Warp(sourceControlPoints, targetControlPoints, esriGeoTransTypeEnum.esriGeoTransPolyOrder1, defaultGeometry)
+                        rasterGeometryProc.Warp(sourceControlPoints, targetControlPoints, esriGeoTransTypeEnum.esriGeoTransPolyOrder1, defaultRaster)
                         ' Register follows Warp on the same raster and stores the warp with the
                         ' source dataset. The layer below is built from that raster.
-                        rasterGeometryProc.Register(defaultGeometry)
+                        rasterGeometryProc.Register(defaultRaster)
 
                         ' Create raster layer from geolocated raster
                         rasterLayer = New RasterLayerClass
-                        rasterLayer.CreateFromRaster(defaultGeometry)
+                        rasterLayer.CreateFromRaster(defaultRaster)
 
                     End If
                 End If
