@@ -1394,14 +1394,14 @@ Public Class UAOMapServices
         If p_SpatialReference Is Nothing Then
 
             ' this version of the standard code works under windows XP and Windows 7 both
-            Dim tmpSpatialReference As Int32
+            Dim bytesRead As Int32
             Dim tmpPrjSpatialReference As ESRI.ArcGIS.Geometry.IPRJSpatialReferenceGEN = Nothing
 
             ' this should always be (default) WGS84
             m_SpatialReference = New ESRI.ArcGIS.Geometry.GeographicCoordinateSystem
             tmpPrjSpatialReference = CType(m_SpatialReference, ESRI.ArcGIS.Geometry.IPRJSpatialReferenceGEN)
 
-            Call tmpPrjSpatialReference.ImportSpatialReferenceFromPRJ(k_DefaultSpatialReferenceString, tmpSpatialReference)
+            Call tmpPrjSpatialReference.ImportSpatialReferenceFromPRJ(k_DefaultSpatialReferenceString, bytesRead)
             ' The XY domain is limited to −180..180 and −90..90. Coordinates outside that range
             ' cannot be stored in geometries that use this reference.
             m_SpatialReference.SetDomain(-180, 180.0, -90.0, 90.0)
