@@ -146,10 +146,10 @@ Public Class DActiveAOIManager
                 ' A clone is projected so the stored shape stays in WGS 1984.
                 Dim projectedGeometry As IGeometry = clonedGeom.Clone
                 projectedGeometry.Project(projectSpatialReference)
-                Dim participants As IArea = projectedGeometry
+                Dim projectedArea As IArea = projectedGeometry
                 ' Square metres divided by 1,000,000 gives km², e.g. 2,500,000 m² stores 2.5. Abs
                 ' is used because ring orientation can make the area negative.
-                feat.Value(feat.Fields.FindField(k_AreaField)) = Math.Abs(participants.Area / 1000000)
+                feat.Value(feat.Fields.FindField(k_AreaField)) = Math.Abs(projectedArea.Area / 1000000)
                 ' The row is written only here; until then the class is left empty.
                 row.Store()
             End If
