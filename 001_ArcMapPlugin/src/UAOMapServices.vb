@@ -1458,7 +1458,6 @@ Public Class UAOMapServices
         ' The checks run in a fixed order and stop at the first failure, and only that failure's
         ' key is left in p_ReturnMessage. A Nothing geometry fails first, and AndAlso on the
         ' following tests keeps them from dereferencing it.
-        Dim result As Boolean = False
 
         'project geometry points onto euclidic carthesian spatial reference
         'use autocorrect to handle self-intersect
@@ -1575,9 +1574,7 @@ Public Class UAOMapServices
 
         End If
 
-        result = success
-
-        Return result
+        Return success
     End Function
 
 
