@@ -78,7 +78,6 @@ Public Class UAOCmdDrawPolyAOI
     Protected Overrides Function DrawAOI() As IGeometricFigure
         Dim mActiveView As IActiveView
         Dim layerout As IFeatureLayer = Nothing
-        Dim createdGeometricFigure As IGeometricFigure
 
         Dim ScreenSymbol As ISimpleLineSymbol = New SimpleLineSymbolClass
         Dim geom As ESRI.ArcGIS.Geometry.IGeometry
@@ -102,8 +101,6 @@ Public Class UAOCmdDrawPolyAOI
         ' coordinate system. A cancelled drawing gives Nothing, and so no AOI.
         If geom IsNot Nothing Then geom.SpatialReference = m_Map.SpatialReference
         ' The drawn shape is passed to ConvertPolygon and the result is returned as it is.
-        createdGeometricFigure = ArcGISWrapper.ConvertPolygon(geom)
-
-        Return createdGeometricFigure
+        Return ArcGISWrapper.ConvertPolygon(geom)
     End Function
 End Class

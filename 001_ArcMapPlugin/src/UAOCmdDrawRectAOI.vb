@@ -82,7 +82,6 @@ Public Class UAOCmdDrawRectAOI
     Protected Overrides Function DrawAOI() As IGeometricFigure
         Dim mActiveView As IActiveView
         Dim layerout As IFeatureLayer = Nothing
-        Dim createdGeometricFigure As IGeometricFigure
 
         Dim ScreenSymbol As ISimpleLineSymbol = New SimpleLineSymbolClass
         Dim geom As ESRI.ArcGIS.Geometry.IGeometry
@@ -106,8 +105,6 @@ Public Class UAOCmdDrawRectAOI
         ' coordinate system. A cancelled drawing gives Nothing, and so no AOI.
         If geom IsNot Nothing Then geom.SpatialReference = m_Map.SpatialReference
         ' The result of ConvertPolygon is returned as it is.
-        createdGeometricFigure = ArcGISWrapper.ConvertPolygon(geom)
-
-        Return createdGeometricFigure
+        Return ArcGISWrapper.ConvertPolygon(geom)
     End Function
 End Class
