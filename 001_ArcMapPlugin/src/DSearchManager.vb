@@ -874,12 +874,12 @@ Public Class DSearchManager
                 Dim featuresCollection As JsonArray
 
                 featuresCollection = JSONContents("features")
-                Dim obj2 As Object
+                Dim l_Feature As Object
 
                 Dim l_ADMResult As BADMResult
-                For Each obj2 In featuresCollection
+                For Each l_Feature In featuresCollection
                     l_ADMResult = New BADMResult()
-                    requestParams = CType(obj2, JsonObject)
+                    requestParams = CType(l_Feature, JsonObject)
                     requestParams = CType(requestParams("properties"), JsonObject)
 
                     l_ADMResult.AcquisitionDate = ParseJSonPropertyAsString(requestParams, "http://adm.i3.com/ont#acquisitionDate")
@@ -923,7 +923,7 @@ Public Class DSearchManager
                     l_ADMResult.Datadoors_productUid = ParseJSonPropertyAsString(requestParams, "http://adm.i3.com/ont/datadoors#productUid")
 
                     Try
-                        requestParams = CType(obj2, JsonObject)("geometry")
+                        requestParams = CType(l_Feature, JsonObject)("geometry")
                         If (requestParams IsNot Nothing) Then
                             l_ADMResult.JSONGeometry = requestParams.ToString
                         Else
