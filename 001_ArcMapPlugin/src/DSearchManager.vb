@@ -415,7 +415,7 @@ Public Class DSearchManager
                     End Try
 
                     'We load the reply
-                    Dim myHttpWebResponse As HttpWebResponse = CType(l_Response, HttpWebResponse)
+                    Dim myHttpWebResponse As HttpWebResponse = l_Response
 
                     Dim lb_ValidReply As Boolean = myHttpWebResponse.StatusDescription.Equals("OK")
                     If Not lb_ValidReply Then
