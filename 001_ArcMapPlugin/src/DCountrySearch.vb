@@ -92,9 +92,8 @@ Public Class DCountrySearch
                 If TypeOf elt Is Jayrock.Json.JsonObject Then
                     Dim eltJo = CType(elt, Jayrock.Json.JsonObject)
 
-                    Dim j2 As Jayrock.Json.JsonObject = eltJo("properties")
-                    Dim val2 As String = j2("ISO_2DIGIT")
-                    country_code = val2
+                    Dim properties As Jayrock.Json.JsonObject = eltJo("properties")
+                    country_code = properties("ISO_2DIGIT")
 
                     Dim geom As Jayrock.Json.JsonObject = eltJo("geometry")
 
