@@ -172,24 +172,24 @@ Public Class UAOCmdGo
                                        ByRef l_SearchGroupName As String, _
                                        ByRef l_ResultGDB As String) As Integer
 
-        Dim td As IFeatureClass
+        Dim DaliFeatureClass As IFeatureClass
 
         Dim dm As IDDaliResultManager
 
-        Dim ReviewState As Integer = 0
+        Dim ResultCount As Integer = 0
 
         Dim SatName As String = BSearchManager.DALI_SAT_NAME
 
         'Open dali results feature classes
         dm = New DDaliResultManager
         ' This is the same GDB path that OnClick passes to executeRequest.
-        td = dm.Create(IO.Path.Combine(l_ResultStorageDirectory, l_ResultGDB), BSearchManager.DALI_SAT_NAME)
+        DaliFeatureClass = dm.Create(IO.Path.Combine(l_ResultStorageDirectory, l_ResultGDB), BSearchManager.DALI_SAT_NAME)
 
-        If Not td Is Nothing Then
-            ReviewState = FeatureClassCount(td)
+        If Not DaliFeatureClass Is Nothing Then
+            ResultCount = FeatureClassCount(DaliFeatureClass)
 
             'dali results were found
-            If ReviewState > 0 Then
+            If ResultCount > 0 Then
                 Dim pMxDocument As IMxDocument
 
                 'Add a group layer to more easily manage results
@@ -217,14 +217,14 @@ Public Class UAOCmdGo
                 End If
 
                 pMxDocument = CType(m_pApplication.Document, IMxDocument)
-                AddFeatureLayer(pMxDocument, SatName & " " & l_Suffix, td, l_SearchGroupName, DaliLayerFile)
+                AddFeatureLayer(pMxDocument, SatName & " " & l_Suffix, DaliFeatureClass, l_SearchGroupName, DaliLayerFile)
             End If
 
         End If
 
 
         'Return the number of dali results found
-        Return ReviewState
+        Return ResultCount
     End Function
 
     ''' <summary>
