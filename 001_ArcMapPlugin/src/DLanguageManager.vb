@@ -93,7 +93,7 @@ Public Class DLanguageManager
                     End While
                     If _MultiLine Then
                         _ValueSegment = _ValueSegment + _Value
-                        _Value = _ValueSegment.ToString
+                        _Value = _ValueSegment
                         _MultiLine = False
                     End If
 
