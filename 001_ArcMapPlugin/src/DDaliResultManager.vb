@@ -10,11 +10,7 @@ Public Class DDaliResultManager
     Implements IDDaliResultManager
 
     Public Overrides Function Create(ByRef p_Path As String, ByRef p_FeatureClassName As String) As ESRI.ArcGIS.Geodatabase.IFeatureClass Implements IDDaliResultManager.Create
-        Dim fclass As ESRI.ArcGIS.Geodatabase.IFeatureClass = Nothing
-
-        fclass = MyBase.Create(p_Path, p_FeatureClassName)
-
-        Return fclass
+        Return MyBase.Create(p_Path, p_FeatureClassName)
 
     End Function
 
