@@ -14,9 +14,7 @@ Public Class DADMResultManager
     End Sub
 
     Public Overloads Overrides Function Create(ByRef p_Path As String, ByRef p_FeatureClassName As String) As ESRI.ArcGIS.Geodatabase.IFeatureClass Implements IDADMResultManager.Create
-        Dim fc As IFeatureClass = Nothing
-        fc = MyBase.Create(p_Path, p_FeatureClassName)
-        Return fc
+        Return MyBase.Create(p_Path, p_FeatureClassName)
     End Function
     ''' <summary>
     ''' Defines the attribute columns. AddResult looks each column up by this exact name. If a name
