@@ -432,8 +432,7 @@ Public Class DADMResultManager
     End Sub
 
     Protected Function GetResultWhereClause(ByRef p_WhereClause As String) As List(Of IBADMResult)
-        Dim pResults As New List(Of IBADMResult)
-        Return pResults
+        Return New List(Of IBADMResult)
     End Function
 
     ''' <summary>
