@@ -459,11 +459,11 @@ Public Class DADMResultManager
         If p_IDs.Count > 0 Then
             For Each ID As Integer In p_IDs
                 Dim whereClause As String = "OBJECTID = " + ID.ToString()
-                Dim pDCCOResults As List(Of IBADMResult) = GetResultWhereClause(whereClause)
+                Dim pADMResults As List(Of IBADMResult) = GetResultWhereClause(whereClause)
 
-                For Each pDCCOResult As IBADMResult In pDCCOResults
+                For Each pADMResult As IBADMResult In pADMResults
 
-                    pResults.Add(pDCCOResult)
+                    pResults.Add(pADMResult)
                 Next
             Next
         Else
