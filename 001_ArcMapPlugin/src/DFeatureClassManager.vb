@@ -19,10 +19,8 @@ Public Class DFeatureClassManager
     End Function
 
     Public Overridable Function Create(ByRef p_Path As String) As IFeatureClass
-        Dim _FeatureWorkspace As IFeatureWorkspace = Nothing
         Create = Nothing
-        _FeatureWorkspace = Me.OpenOrCreateWorkspace(p_Path)
-        m_FeatureWorkspace = _FeatureWorkspace
+        m_FeatureWorkspace = Me.OpenOrCreateWorkspace(p_Path)
         Create = Me.OpenOrCreateFeatureClass
     End Function
 
