@@ -234,52 +234,52 @@ Public Class UAOCmdKMZExport
 
           ' Each result is handled on its own. A failure shows the exception dialog and the loop
           ' moves on to the next result.
-          For Each result2 As IBDaliResult In results
+          For Each daliResult As IBDaliResult In results
             Dim aScene As IBExportSceneCriteria = Nothing
             Try
               'Créer un scene
               aScene = New BExportSceneCriteria
 
-              Dim imgPath2 As String = Path.Combine(imageDirPath, result2.Id & Right(result2.Shift, 1) & ".jpg")
-              If (Not (System.IO.File.Exists(imgPath2))) Then
-                imgPath2 = kmzNotInitializedImgPath
+              Dim sceneImgPath As String = Path.Combine(imageDirPath, daliResult.Id & Right(daliResult.Shift, 1) & ".jpg")
+              If (Not (System.IO.File.Exists(sceneImgPath))) Then
+                sceneImgPath = kmzNotInitializedImgPath
               End If
 
-              aScene.SceneAcquisitionDate = CDate(result2.AcquisitionDate)
-              aScene.SceneCentrePoint = result2.SceneCenterPoint
+              aScene.SceneAcquisitionDate = CDate(daliResult.AcquisitionDate)
+              aScene.SceneCentrePoint = daliResult.SceneCenterPoint
               aScene.SceneCloudCoverRating = "##Attribut inexistant##"
-              aScene.SceneCloudPercent = result2.CloudCoverPercentage
+              aScene.SceneCloudPercent = daliResult.CloudCoverPercentage
               ' Mid is 1-based, so this takes characters 42 to 45 and 46 to 48, giving a value
               ' such as "0123/456". If Id is shorter than 42 characters, both parts are empty and
               ' the value is "/".
-              aScene.SceneKOverJ = Mid(result2.Id, 42, 4) & "/" & Mid(result2.Id, 46, 3)
-              aScene.MaxShift = result2.MaxShift
-              aScene.SceneQuicklook.ImgPath = imgPath2
-              aScene.SceneReference = result2.Id
-              aScene.SceneSatelliteName = result2.Satellite
+              aScene.SceneKOverJ = Mid(daliResult.Id, 42, 4) & "/" & Mid(daliResult.Id, 46, 3)
+              aScene.MaxShift = daliResult.MaxShift
+              aScene.SceneQuicklook.ImgPath = sceneImgPath
+              aScene.SceneReference = daliResult.Id
+              aScene.SceneSatelliteName = daliResult.Satellite
 
-              aScene.SceneSpectralBand = result2.SensorFamily
+              aScene.SceneSpectralBand = daliResult.SensorFamily
 
-              aScene.SceneIncidenceAngle = result2.IncidenceAngle
-              aScene.SceneShiftAlongTrack = Right(result2.Shift, 1)
+              aScene.SceneIncidenceAngle = daliResult.IncidenceAngle
+              aScene.SceneShiftAlongTrack = Right(daliResult.Shift, 1)
 
               ' aScene holds a reference, so the fields assigned after Add still reach the export.
               ' A scene that fails after this line is taken out of the list again.
               aScenes.getScenesCriterias().Add(aScene)
 
-              aScene.SceneMode = result2.ProductType
+              aScene.SceneMode = daliResult.ProductType
 
-              aScene.SceneImgQualityCode = result2.QualityCode
+              aScene.SceneImgQualityCode = daliResult.QualityCode
 
               '*******************************
               ' #3CORE-2403
               '*******************************
-              If result2.Satellite.ToUpper().StartsWith("PHR") Then
-                aScene.SceneKOverJ = Mid(result2.Id, 41, 2) & "/" & Mid(result2.Id, 43, 2)
-              ElseIf result2.Satellite.ToUpper().StartsWith("SPOT6") Then
-                aScene.SceneKOverJ = Mid(result2.Id, 42, 4) & "/" & Mid(result2.Id, 46, 3)
-              ElseIf result2.Satellite.ToUpper().StartsWith("SPOT") Then
-                aScene.SceneKOverJ = Mid(result2.Id, 2, 3) & "/" & Mid(result2.Id, 5, 3)
+              If daliResult.Satellite.ToUpper().StartsWith("PHR") Then
+                aScene.SceneKOverJ = Mid(daliResult.Id, 41, 2) & "/" & Mid(daliResult.Id, 43, 2)
+              ElseIf daliResult.Satellite.ToUpper().StartsWith("SPOT6") Then
+                aScene.SceneKOverJ = Mid(daliResult.Id, 42, 4) & "/" & Mid(daliResult.Id, 46, 3)
+              ElseIf daliResult.Satellite.ToUpper().StartsWith("SPOT") Then
+                aScene.SceneKOverJ = Mid(daliResult.Id, 2, 3) & "/" & Mid(daliResult.Id, 5, 3)
                 ' Substring(21, 1) is the 22nd character. The length test avoids an out-of-range
                 ' exception, and shorter references get "0".
                 If aScene.SceneReference.Length >= 22 Then
@@ -290,9 +290,9 @@ Public Class UAOCmdKMZExport
               End If
 
               'Ajouter un scene
-              aScene.SceneQuicklook.URL = Security.SecurityElement.Escape(result2.ImageUrl)
-              aScene.SceneQuicklook.Bounds = result2.Quadrangle.getRectangleContainer() 'Pas besoin de faire appel au service
-              aScene.SceneCoordinates = result2.Quadrangle
+              aScene.SceneQuicklook.URL = Security.SecurityElement.Escape(daliResult.ImageUrl)
+              aScene.SceneQuicklook.Bounds = daliResult.Quadrangle.getRectangleContainer() 'Pas besoin de faire appel au service
+              aScene.SceneCoordinates = daliResult.Quadrangle
 
             Catch ex As Exception
               aScenes.getScenesCriterias().Remove(aScene)
