@@ -206,7 +206,7 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                 'Preparation du statusBar progress dialog
                 m_pApplication.StatusBar.ShowProgressBar("Dowloading QL", 0, results.Count, 1, True)
 
-                For Each result2 As IBDaliResult In results
+                For Each daliResult As IBDaliResult In results
 
                     ' A failure for one result shows the exception dialog and moves on to the next.
                     Try
@@ -227,15 +227,15 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                         'Image à géolocaliser
                         '********************
                         ' #CORE-2986: Download the image that is not to be geolocated first
-                        namingConvention = Right(result2.Shift, 1)
+                        namingConvention = Right(daliResult.Shift, 1)
 
                         ' The plain preview is fetched first, as <Id><shift>.jpg, the name the exports
                         ' look for; only the second, reprojected file (<Id><shift>_4326.jpg) is placed
                         ' on the map.
-                        imgFilename = BQuickLookmanager.GetInstance.DownloadQuicklook(result2.ImageUrl, result2.Id & namingConvention, "", "")
+                        imgFilename = BQuickLookmanager.GetInstance.DownloadQuicklook(daliResult.ImageUrl, daliResult.Id & namingConvention, "", "")
 
                         '#3CORE-2956 -- Telecharger le QL à géolocaliser avec l'option SRS=EPSG:4326
-                        rasterFilePath = BQuickLookmanager.GetInstance.DownloadQuicklook(result2.ImageUrl & "&PR=4326", result2.Id & namingConvention & "_4326", "", "")
+                        rasterFilePath = BQuickLookmanager.GetInstance.DownloadQuicklook(daliResult.ImageUrl & "&PR=4326", daliResult.Id & namingConvention & "_4326", "", "")
 
                         'Positionner les ql reçus sur la carte
                         If File.Exists(rasterFilePath) Then
@@ -247,16 +247,16 @@ Public Overridable Sub OnClick() Implements ESRI.ArcGIS.SystemUI.ICommand.OnClic
                             Application.DoEvents()
 
                             'Gérer l'ouverture multiple du rasterLayer lors du géoloc
-                            pRasterLayer = UAOMapServices.GeolocateRaster(m_pApplication.Document, rasterFilePath, result2.Quadrangle, False)
+                            pRasterLayer = UAOMapServices.GeolocateRaster(m_pApplication.Document, rasterFilePath, daliResult.Quadrangle, False)
 
-                            If Not pRasterLayer Is Nothing Then pRasterLayer.Name = result2.Id
+                            If Not pRasterLayer Is Nothing Then pRasterLayer.Name = daliResult.Id
 
                             'Insérer ql's des résultats à la position insertionne de la géoloc
                             rasterLayerName = UAOMapServices.FindContainingLayerName(m_pApplication.Document, Nothing, ResultName)
 
                             'Positionner le QL à sa position d'origine de géoloc dans la TOC
                             If Not pRasterLayer Is Nothing Then
-                                UAOMapServices.AddRasterLayer(m_pApplication.Document, result2.Id, pRasterLayer, rasterLayerName, "")
+                                UAOMapServices.AddRasterLayer(m_pApplication.Document, daliResult.Id, pRasterLayer, rasterLayerName, "")
                                 'Provoquer l'affichages de tous les messages en files d'attentes
                                 Application.DoEvents()
                             End If
