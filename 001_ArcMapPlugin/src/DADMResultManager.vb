@@ -14,9 +14,7 @@ Public Class DADMResultManager
     End Sub
 
     Public Overloads Overrides Function Create(ByRef p_Path As String, ByRef p_FeatureClassName As String) As ESRI.ArcGIS.Geodatabase.IFeatureClass Implements IDADMResultManager.Create
-        Dim fc As IFeatureClass = Nothing
-        fc = MyBase.Create(p_Path, p_FeatureClassName)
-        Return fc
+        Return MyBase.Create(p_Path, p_FeatureClassName)
     End Function
     ''' <summary>
     ''' Defines the attribute columns. AddResult looks each column up by this exact name. If a name
@@ -434,8 +432,7 @@ Public Class DADMResultManager
     End Sub
 
     Protected Function GetResultWhereClause(ByRef p_WhereClause As String) As List(Of IBADMResult)
-        Dim pResults As New List(Of IBADMResult)
-        Return pResults
+        Return New List(Of IBADMResult)
     End Function
 
     ''' <summary>
@@ -462,11 +459,11 @@ Public Class DADMResultManager
         If p_IDs.Count > 0 Then
             For Each ID As Integer In p_IDs
                 Dim whereClause As String = "OBJECTID = " + ID.ToString()
-                Dim pDCCOResults As List(Of IBADMResult) = GetResultWhereClause(whereClause)
+                Dim pADMResults As List(Of IBADMResult) = GetResultWhereClause(whereClause)
 
-                For Each pDCCOResult As IBADMResult In pDCCOResults
+                For Each pADMResult As IBADMResult In pADMResults
 
-                    pResults.Add(pDCCOResult)
+                    pResults.Add(pADMResult)
                 Next
             Next
         Else
