@@ -27,7 +27,7 @@ Partial Class SearchPreferences
         Me.DefaultAcqPeriodLDaysLabel = New System.Windows.Forms.Label()
         Me.DefaultAcqPeriodLastLabel = New System.Windows.Forms.Label()
         Me.DefaultAcquisitionPeriodDays = New System.Windows.Forms.ComboBox()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.CancelBtn = New System.Windows.Forms.Button()
         Me.SaveBtn = New System.Windows.Forms.Button()
         Me.DefaultBtn = New System.Windows.Forms.Button()
         Me.AngleOfIncidenceUC1 = New ArcMapPlugin.AngleOfIncidenceUC()
@@ -78,15 +78,15 @@ Partial Class SearchPreferences
         Me.DefaultAcquisitionPeriodDays.Size = New System.Drawing.Size(49, 21)
         Me.DefaultAcquisitionPeriodDays.TabIndex = 4
         '
-        'Button2
+        'CancelBtn
         '
-        Me.Button2.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Button2.Location = New System.Drawing.Point(208, 210)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(76, 21)
-        Me.Button2.TabIndex = 9
-        Me.Button2.Text = "Cancel"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.CancelBtn.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CancelBtn.Location = New System.Drawing.Point(208, 210)
+        Me.CancelBtn.Name = "CancelBtn"
+        Me.CancelBtn.Size = New System.Drawing.Size(76, 21)
+        Me.CancelBtn.TabIndex = 9
+        Me.CancelBtn.Text = "Cancel"
+        Me.CancelBtn.UseVisualStyleBackColor = True
         '
         'SaveBtn
         '
@@ -140,7 +140,7 @@ Partial Class SearchPreferences
         Me.Controls.Add(Me.AngleOfIncidenceUC1)
         Me.Controls.Add(Me.MaximumCloudCoverageUC)
         Me.Controls.Add(Me.SaveBtn)
-        Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.CancelBtn)
         Me.Controls.Add(Me.DefaultAcqPeriodGroupBox)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -155,7 +155,7 @@ Partial Class SearchPreferences
     Friend WithEvents DefaultAcqPeriodLDaysLabel As System.Windows.Forms.Label
     Friend WithEvents DefaultAcqPeriodLastLabel As System.Windows.Forms.Label
     Friend WithEvents DefaultAcquisitionPeriodDays As System.Windows.Forms.ComboBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents CancelBtn As System.Windows.Forms.Button
     Friend WithEvents SaveBtn As System.Windows.Forms.Button
     Friend WithEvents AngleOfIncidenceUC1 As ArcMapPlugin.AngleOfIncidenceUC
     Friend WithEvents MaximumCloudCoverageUC As ArcMapPlugin.MaximumCloudCoverageUC

@@ -67,7 +67,7 @@ Public Class SearchPreferences
     ''' Cancel puts the saved settings back into the controls. Both calls are needed because the
     ''' incidence angle is restored only in ReLoadLanguage.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub CancelBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelBtn.Click
         Init()
         ReLoadLanguage()
     End Sub
