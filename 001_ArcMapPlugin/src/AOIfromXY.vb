@@ -181,9 +181,9 @@ Public Class AOIfromXY
         Select Case TabControls.SelectedIndex
             Case 0 'Rectangle...
                 Dim TopLeftLatLng As LatLng = RectTopLeftLatLngGeoCoordinate.getLatLng
-                Dim BottomLeftLatLng As LatLng = RectBottomRightLatLngGeoCoordinate.getLatLng
+                Dim BottomRightLatLng As LatLng = RectBottomRightLatLngGeoCoordinate.getLatLng
 
-                RetrievedGeometricFigure = Quadrangle.CreateQuadrangle(TopLeftLatLng, BottomLeftLatLng, True)
+                RetrievedGeometricFigure = Quadrangle.CreateQuadrangle(TopLeftLatLng, BottomRightLatLng, True)
             Case 1 'Polygon
                 Dim RetrievedPolygon As IPolygon = New Polygon()
                 Dim i As Integer
