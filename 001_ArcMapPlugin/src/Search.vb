@@ -180,15 +180,15 @@ Public Class Search
     ''' do not overlap, so a line goes to only one of the getSearch lists.
     ''' </summary>
     Public Function getSearchDaliIds() As List(Of String)
-        Dim listOfIdsNotValid As List(Of String) = New List(Of String)
+        Dim listOfDaliIds As List(Of String) = New List(Of String)
         Dim strReader As StringReader = New StringReader(SearchByIdListOfProductsIdsTextArea.Text)
         While strReader.Peek <> -1
             Dim line As String = strReader.ReadLine()
             If isADaliID(line) Then
-                listOfIdsNotValid.Add(line)
+                listOfDaliIds.Add(line)
             End If
         End While
-        Return listOfIdsNotValid
+        Return listOfDaliIds
     End Function
 
 
@@ -196,30 +196,30 @@ Public Class Search
     ''' Returns each line of exactly 50 characters.
     ''' </summary>
     Public Function getSearchPhrIds() As List(Of String)
-        Dim listOfIdsNotValid As List(Of String) = New List(Of String)
+        Dim listOfPhrIds As List(Of String) = New List(Of String)
         Dim strReader As StringReader = New StringReader(SearchByIdListOfProductsIdsTextArea.Text)
         While strReader.Peek <> -1
             Dim line As String = strReader.ReadLine()
             If isAPhrID(line) Then
-                listOfIdsNotValid.Add(line)
+                listOfPhrIds.Add(line)
             End If
         End While
-        Return listOfIdsNotValid
+        Return listOfPhrIds
     End Function
 
     ''' <summary>
     ''' Returns each line of exactly 54 characters.
     ''' </summary>
     Public Function getSearchSpo67Ids() As List(Of String)
-        Dim listOfIdsNotValid As List(Of String) = New List(Of String)
+        Dim listOfSpo67Ids As List(Of String) = New List(Of String)
         Dim strReader As StringReader = New StringReader(SearchByIdListOfProductsIdsTextArea.Text)
         While strReader.Peek <> -1
             Dim line As String = strReader.ReadLine()
             If isASpo67ID(line) Then
-                listOfIdsNotValid.Add(line)
+                listOfSpo67Ids.Add(line)
             End If
         End While
-        Return listOfIdsNotValid
+        Return listOfSpo67Ids
     End Function
 
     ''' <summary>
