@@ -85,9 +85,9 @@ Public Class DegreesMinutesSeconds
 	''' </summary>
 	Public Function DecimalValue() As Double
 		If (Degrees >= 0) And Sign = "" Then
-			Return (CDbl(Degrees) + (CDbl(Minutes) / 60) + (CDbl(Seconds) / 3600))
+			Return (Degrees + (CDbl(Minutes) / 60) + (CDbl(Seconds) / 3600))
 		Else
-			Return (CDbl(Degrees) - (CDbl(Minutes) / 60) - (CDbl(Seconds) / 3600))
+			Return (Degrees - (CDbl(Minutes) / 60) - (CDbl(Seconds) / 3600))
 		End If
 	End Function
 
