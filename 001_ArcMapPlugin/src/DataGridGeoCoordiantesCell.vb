@@ -43,8 +43,7 @@ Public Class DataGridGeoCoordiantesCell
 			' Text with a "°" after the first character is parsed as degrees-minutes-seconds;
 			' anything else goes through CDbl.
 			If Me.Value.ToString.IndexOf("°") > 0 Then
-				Dim tmpVal As String = CStr(Me.Value)
-				decimalValue = GeoUtils.Convert_Decimal(tmpVal)
+				decimalValue = GeoUtils.Convert_Decimal(CStr(Me.Value))
 			Else
 				decimalValue = CDbl(Me.Value)
 			End If
