@@ -170,9 +170,9 @@ Public Class Polygon
         Dim second_factor As Single
         Dim area As Single = 0
         For i As Integer = 0 To pointsAr.Length - 2
-            second_factor = CSng((pointsAr(i).Longitude * pointsAr(CInt(i + 1)).Latitude) - (pointsAr(CInt(i + 1)).Longitude * pointsAr(i).Latitude))
-            X += (pointsAr(i).Longitude + pointsAr(CInt(i + 1)).Longitude) * second_factor
-            Y += (pointsAr(i).Latitude + pointsAr(CInt(i + 1)).Latitude) * second_factor
+            second_factor = CSng((pointsAr(i).Longitude * pointsAr(i + 1).Latitude) - (pointsAr(i + 1).Longitude * pointsAr(i).Latitude))
+            X += (pointsAr(i).Longitude + pointsAr(i + 1).Longitude) * second_factor
+            Y += (pointsAr(i).Latitude + pointsAr(i + 1).Latitude) * second_factor
         Next
 
         ' Divide by 6 times the polygon's area.
@@ -186,8 +186,8 @@ Public Class Polygon
 
         ' If the signed area is positive, reverse the signs.
         If area > 0 Then
-            X = CSng(X * -1)
-            Y = CSng(Y * -1)
+            X = X * -1
+            Y = Y * -1
         End If
 
         Return New LatLng(CDbl(Y), CDbl(X))
