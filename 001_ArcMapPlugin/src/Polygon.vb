@@ -26,8 +26,7 @@ Public Class Polygon
     Public Sub New(pointList As String, separator As String)
         m_points = New List(Of LatLng)()
 
-        Dim pList As String = pointList
-        Dim tempArray As String() = pList.Split(CChar(separator))
+        Dim tempArray As String() = pointList.Split(CChar(separator))
         Dim maxY As Double = Double.MinValue
         Dim minY As Double = Double.MaxValue
         Dim cumul As Double = 0
