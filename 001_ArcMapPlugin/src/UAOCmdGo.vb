@@ -342,7 +342,7 @@ Public Class UAOCmdGo
     End Sub
 
     ''' <summary>
-    ''' Only ever checks. A False argument, or a state that is already checked, changes nothing.
+    ''' Sets the check to p_Check; nothing changes when it is already so.
     ''' </summary>
     Protected Sub CheckMenu(ByVal p_Check As Boolean)
         If (p_Check <> m_Checked) Then
