@@ -2,7 +2,7 @@ Imports ESRI.ArcGIS.Carto
 Imports ESRI.ArcGIS.DataSourcesGDB
 Imports ESRI.ArcGIS.Geodatabase
 Imports ESRI.ArcGIS.Output
-Imports ESRI.ArcGIS.system
+Imports ESRI.ArcGIS.esriSystem
 Imports ESRI.ArcGIS.SystemUI
 Imports ESRI.ArcGIS.Framework
 Imports ESRI.ArcGIS.ArcMapUI
