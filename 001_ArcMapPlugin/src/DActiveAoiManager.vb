@@ -124,19 +124,19 @@ Public Class DActiveAOIManager
                 ' -------------------------------------------------------------
 
                 ' project on a world cylindrical equal area projection
-                Dim albersProjection As IProjectedCoordinateSystem
+                Dim equalAreaProjection As IProjectedCoordinateSystem
                 Dim projectSpatialReference As ISpatialReference = Nothing
 
                 Dim sourceArea As IArea = feat.Shape
-                albersProjection = spatialReferenceFactory.CreateProjectedCoordinateSystem(esriSRProjCS4Type.esriSRProjCS_World_CylindricalEqualArea)
+                equalAreaProjection = spatialReferenceFactory.CreateProjectedCoordinateSystem(esriSRProjCS4Type.esriSRProjCS_World_CylindricalEqualArea)
                 ' The standard parallel and central meridian are centred on the polygon's centroid
                 ' to keep shape distortion low; the projection is equal-area, so measured area is
                 ' preserved.
-                albersProjection.StandardParallel1 = sourceArea.Centroid.Y
-                albersProjection.CentralMeridian(True) = sourceArea.Centroid.X
-                albersProjection.FalseEasting = 0
-                albersProjection.FalseNorthing = 0
-                projectSpatialReference = albersProjection
+                equalAreaProjection.StandardParallel1 = sourceArea.Centroid.Y
+                equalAreaProjection.CentralMeridian(True) = sourceArea.Centroid.X
+                equalAreaProjection.FalseEasting = 0
+                equalAreaProjection.FalseNorthing = 0
+                projectSpatialReference = equalAreaProjection
                 ' Projected coordinates are in metres around the centroid, with the domain at
                 ' ±5,000 km.
                 projectSpatialReference.SetDomain(-5000000, 5000000, -5000000, 5000000)
