@@ -99,10 +99,10 @@ Public Class BSearchManager
             End Try
         ElseIf Criterias.IsASearchByCCO = True Then
             Try
-                Dim request_ADM As New RequestExecutor(m_idsearchManager, Criterias, resultPathDir, "CCO")
-                request_ADM.ExecuteRequest()
-                If (request_ADM.getException IsNot Nothing) Then
-                    Throw New BException(request_ADM.getException.Message)
+                Dim request_CCO As New RequestExecutor(m_idsearchManager, Criterias, resultPathDir, "CCO")
+                request_CCO.ExecuteRequest()
+                If (request_CCO.getException IsNot Nothing) Then
+                    Throw New BException(request_CCO.getException.Message)
                 End If
 
             Catch ex As Exception
