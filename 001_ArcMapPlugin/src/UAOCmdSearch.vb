@@ -389,8 +389,8 @@ Public Class UAOCmdSearch
             Dim l_Suffix As String = l_date.ToString("yyyyMMdd HHmmss")
             Dim l_ResultStorageDirectory As String = System.IO.Path.Combine(BSettings.GetInstance().StorageDirectory, l_Suffix)
             'Lancement de la recherche à partir des critères paramétrés
-            Dim l_dummy As IGeometricFigure = BActiveAOIManager.GetInstance().GetGeometry
-            BSearchManager.GetInstance.executeRequest(l_dummy, l_ResultStorageDirectory)
+            Dim l_AOIGeometry As IGeometricFigure = BActiveAOIManager.GetInstance().GetGeometry
+            BSearchManager.GetInstance.executeRequest(l_AOIGeometry, l_ResultStorageDirectory)
 
             ' Traitement du résultat
             Dim l_CCOResultManager As IBCCOResultManager
