@@ -332,30 +332,30 @@ Partial Public Class UAOExtension
 
     Private Sub DeleteLayer(ByRef p_MxDocument As IMxDocument)
         Dim enumLayers As IEnumLayer = Nothing
-        Dim ll As ILayer = Nothing
+        Dim layer As ILayer = Nothing
         ' Recursive is False, so only top-level layers of the focus map are tested. Result layers
         ' inside a group layer are not removed.
         enumLayers = p_MxDocument.FocusMap.Layers(Nothing, False)
         enumLayers.Reset()
-        ll = enumLayers.Next
+        layer = enumLayers.Next
 
-        Do Until ll Is Nothing ' jusqu'à la fin
-            Dim test As String = ""
-            Dim toto As String = ll.Name
-            test = ""
+        Do Until layer Is Nothing ' jusqu'à la fin
+            Dim maskedName As String = ""
+            Dim layerName As String = layer.Name
+            maskedName = ""
             ' Each digit becomes '?', so "Results 12345678 123456" turns into "Results ????????
             ' ??????" and matches. A name with a letter in any of those positions does not match.
-            test = toto.Replace(CStr(0), "?").Replace(CStr(1), "?").Replace(CStr(2), "?").Replace(CStr(3), "?").Replace(CStr(4), "?").Replace(CStr(5), "?").Replace(CStr(6), "?").Replace(CStr(7), "?").Replace(CStr(8), "?").Replace(CStr(9), "?")
+            maskedName = layerName.Replace(CStr(0), "?").Replace(CStr(1), "?").Replace(CStr(2), "?").Replace(CStr(3), "?").Replace(CStr(4), "?").Replace(CStr(5), "?").Replace(CStr(6), "?").Replace(CStr(7), "?").Replace(CStr(8), "?").Replace(CStr(9), "?")
 
 
-            If test.EndsWith("???????? ??????") Then
-                p_MxDocument.FocusMap.DeleteLayer(ll)
+            If maskedName.EndsWith("???????? ??????") Then
+                p_MxDocument.FocusMap.DeleteLayer(layer)
             End If
-            ll = enumLayers.Next
+            layer = enumLayers.Next
         Loop
         ' The enumerator and the last layer reference are cleared before GC.Collect so they can be
         ' collected. The caller then waits 2000 ms before this method returns.
-        ll = Nothing
+        layer = Nothing
         enumLayers = Nothing
         System.GC.Collect()
         System.Threading.Thread.Sleep(2000)
