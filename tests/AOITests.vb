@@ -134,12 +134,7 @@ Public Class AOITests
                                            Dim l_Values = {"RectTopLeftLatLngGeoCoordinate", l_Rectangle(0), l_Rectangle(1), "RectBottomRightLatLngGeoCoordinate", l_Rectangle(2), l_Rectangle(3), "PointLatLngGeoCoordinate", "45", "5"}
                                            For i = 0 To 6 Step 3
                                                Dialogs.Find(Of Control)(f, l_Values(i), "LatGeoCoordinate", "DecimalDeegreeTxtBox").Text = l_Values(i + 1)
-                                               ' Typed key by key, each key added to the box's text as it stands.
-                                               Dim l_Long = Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox")
-                                               l_Long.Text = ""
-                                               For Each l_Key In l_Values(i + 2)
-                                                   l_Long.Text &= l_Key
-                                               Next
+                                               Dialogs.TypeKeys(Dialogs.Find(Of Control)(f, l_Values(i), "LongGeoCoordinate", "DecimalDeegreeTxtBox"), l_Values(i + 2))
                                            Next
                                            Dialogs.Find(Of Control)(f, "DblPointRadius").Text = "10"
                                            If p_Tab = 1 Then

@@ -39,6 +39,14 @@ Public Class Dialogs
                End Sub
     End Function
 
+    ''' <summary>Types p_Text into p_Box key by key, each key added to the box's text as it stands.</summary>
+    Public Shared Sub TypeKeys(ByVal p_Box As Control, ByVal p_Text As String)
+        p_Box.Text = ""
+        For Each l_Key In p_Text
+            p_Box.Text &= l_Key
+        Next
+    End Sub
+
     ''' <summary>The form's title, message and buttons ("-" before a disabled one), to tell which form it was.</summary>
     Private Shared Function Describe(ByVal p_Form As Form, ByVal p_Message As FieldInfo) As String
         Return p_Form.Text & If(p_Message Is Nothing, "", ": " & CStr(p_Message.GetValue(p_Form))) & " [" &

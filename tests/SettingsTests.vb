@@ -59,12 +59,7 @@ Public Class SettingsTests
                         Dialogs.Find(Of ComboBox)(f, "DefaultAcquisitionPeriodDays").SelectedItem = "90"
                         Dialogs.Find(Of ComboBox)(f, "MaxCloudCovCB").SelectedItem = "50"
                         Dialogs.Find(Of ComboBox)(f, "AngleOfIncidenceComboBox").SelectedIndex = 3
-                        ' Typed key by key, each key added to the box's text as it stands.
-                        Dim l_Maximum As TextBox = Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox")
-                        l_Maximum.Text = ""
-                        For Each l_Key In "12.05"
-                            l_Maximum.Text &= l_Key
-                        Next
+                        Dialogs.TypeKeys(Dialogs.Find(Of TextBox)(f, "AngleOfIncidenceToTextBox"), "12.05")
                         Dialogs.Press("Save")(f)
                     End Sub)
                 Assert.Equal({0.5, 12.05, 90}, {l_Criterias.MaxCloudCoverage, l_Criterias.MaxIncidence, (Date.Today - l_Criterias.StartDate.Date).TotalDays})
